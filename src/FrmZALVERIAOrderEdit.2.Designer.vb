@@ -1,0 +1,57 @@
+Partial Class FrmZALVERIAOrderEdit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents grpItemLines As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents LblItemCnt As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents LblPieceCnt As System.Windows.Forms.Label
+    Friend WithEvents LblProblemItems As System.Windows.Forms.Label
+    Friend WithEvents BtnSaveAsTemplate As System.Windows.Forms.Button
+    Friend WithEvents BtnSend As System.Windows.Forms.Button
+    Friend WithEvents LblOrdTot As System.Windows.Forms.Label
+    Friend WithEvents lblCustomer As System.Windows.Forms.Label
+    Friend WithEvents grpLines As System.Windows.Forms.GroupBox
+    Friend WithEvents ChkSortDesc As System.Windows.Forms.CheckBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents CboSortLinesBy As System.Windows.Forms.ComboBox
+    Friend WithEvents Btn10Key As System.Windows.Forms.Button
+    Friend WithEvents BtnLineDel As System.Windows.Forms.Button
+    Friend WithEvents ChkShowAllCol As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkAudio As System.Windows.Forms.CheckBox
+    Friend WithEvents BtnScannerClear As System.Windows.Forms.Button
+    Friend WithEvents BtnItemSearch As System.Windows.Forms.Button
+    Friend WithEvents BtnScannerDump As System.Windows.Forms.Button
+    Friend WithEvents DgLines As System.Windows.Forms.DataGridView
+    Friend WithEvents grpItemEntry As System.Windows.Forms.GroupBox
+    Friend WithEvents LblQty As System.Windows.Forms.Label
+    Friend WithEvents LblQOH As System.Windows.Forms.Label
+    Friend WithEvents LblRtlPakDesc As System.Windows.Forms.Label
+    Friend WithEvents LblItemDescription As System.Windows.Forms.Label
+    Friend WithEvents CboItemUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents TxtEnteredData As System.Windows.Forms.TextBox
+    Friend WithEvents BtnExit As System.Windows.Forms.Button
+    Friend WithEvents BtnDelete As System.Windows.Forms.Button
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents ChkShowAll As System.Windows.Forms.CheckBox
+    Friend WithEvents TxtCustNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents CboCustomer As System.Windows.Forms.ComboBox
+    Friend WithEvents PicAutoSave As System.Windows.Forms.PictureBox
+    Friend WithEvents LblBattery As System.Windows.Forms.Label
+    Friend WithEvents LblMessage As System.Windows.Forms.Label
+    Friend WithEvents BtnCustSearch As System.Windows.Forms.Button
+    Friend WithEvents BtnHeader As System.Windows.Forms.Button
+    Friend WithEvents ChkExportOrder As System.Windows.Forms.CheckBox
+    Friend WithEvents CboOrderType As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TxtRemoteOrderNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtItemNum As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents LblTotCtns As System.Windows.Forms.Label
+    Friend WithEvents LblLastOrdered As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,18 @@
+Namespace My
+    Partial Friend Class MyApplication
+
+        Private Sub MyApplication_UnhandledException(sender As Object, e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
+            Try
+                ' Keeps the application running after an unhandled exception instead of letting
+                ' the framework shut it down.
+                e.ExitApplication = False
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
+        End Sub
+
+        Private Sub MyApplication_NetworkAvailabilityChanged(sender As Object, e As Microsoft.VisualBasic.Devices.NetworkAvailableEventArgs) Handles Me.NetworkAvailabilityChanged
+        End Sub
+
+    End Class
+End Namespace

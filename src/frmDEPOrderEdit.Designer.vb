@@ -1,0 +1,57 @@
+Partial Class frmDEPOrderEdit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblCustomer As System.Windows.Forms.Label
+    Friend WithEvents btnDelete As System.Windows.Forms.Button
+    Friend WithEvents btnExit As System.Windows.Forms.Button
+    Friend WithEvents lblMessage As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtCustNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents btnCustSearch As System.Windows.Forms.Button
+    Friend WithEvents cboCustomer As System.Windows.Forms.ComboBox
+    Friend WithEvents lblCitySt As System.Windows.Forms.Label
+    Friend WithEvents lblAddr1 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents lblPieceCnt As System.Windows.Forms.Label
+    Friend WithEvents lblItemCnt As System.Windows.Forms.Label
+    Friend WithEvents grpItemLines As System.Windows.Forms.GroupBox
+    Friend WithEvents chkAudio As System.Windows.Forms.CheckBox
+    Friend WithEvents btnScannerClear As System.Windows.Forms.Button
+    Friend WithEvents btnScannerDump As System.Windows.Forms.Button
+    Friend WithEvents grpLines As System.Windows.Forms.GroupBox
+    Friend WithEvents dgLines As System.Windows.Forms.DataGridView
+    Friend WithEvents grpItemEntry As System.Windows.Forms.GroupBox
+    Friend WithEvents chkQtyEntry As System.Windows.Forms.CheckBox
+    Friend WithEvents cboItemUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents btnItemSearch As System.Windows.Forms.Button
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtQty As System.Windows.Forms.TextBox
+    Friend WithEvents txtItemNo As System.Windows.Forms.TextBox
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents mnuLineGrid As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblItemDescription As System.Windows.Forms.Label
+    Friend WithEvents chkShowAllCol As System.Windows.Forms.CheckBox
+    Friend WithEvents lblProblemItems As System.Windows.Forms.Label
+    Friend WithEvents lblOrdTot As System.Windows.Forms.Label
+    Friend WithEvents picAutoSave As System.Windows.Forms.PictureBox
+    Friend WithEvents lblBattery As System.Windows.Forms.Label
+    Friend WithEvents btn10Key As System.Windows.Forms.Button
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents grpOrdHdr As System.Windows.Forms.GroupBox
+    Friend WithEvents dtpShipDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblDefReasonHdr As System.Windows.Forms.Label
+    Friend WithEvents cboDefReason As System.Windows.Forms.ComboBox
+    Friend WithEvents lblWarehouse As Label
+    Friend WithEvents cboWarehouse As System.Windows.Forms.ComboBox
+    Friend WithEvents lblUnit As Label
+    Friend WithEvents cboUnit As System.Windows.Forms.ComboBox
+    Friend WithEvents txtPO As System.Windows.Forms.TextBox
+End Class
