@@ -320,8 +320,8 @@ Partial Public Class FrmZALVERIAOrderEdit
             End If
             'didn't find item here. Try other searches
             If Not blnFoundCodeStatus Then
-                objSettings.strDBCnnLog &= "...FindViaCALRODORLogic: " & pstr & "." & vbCrLf
-                mobjItem2.FindViaCALRODORLogic(pstr, "None")
+                objSettings.strDBCnnLog &= "...FindViaDACLogic: " & pstr & "." & vbCrLf
+                mobjItem2.FindViaDACLogic(pstr, "None")
                 'if value blank then unknown item
                 If mobjItem2.strItem.Trim.Length > 0 Then
                     'If value returned is not in file then double check
@@ -568,7 +568,7 @@ Partial Public Class FrmZALVERIAOrderEdit
 
             'didn't find item here. Try other searches
             If Not blnFoundCodeStatus Then
-                mobjItem2.FindViaCALRODORLogic(TxtEnteredData.Text, "None")
+                mobjItem2.FindViaDACLogic(TxtEnteredData.Text, "None")
                 'If value blank then unknownn
                 If mobjItem2.strItem.Trim.Length > 0 Then
                     'If value returned is not in file then double check

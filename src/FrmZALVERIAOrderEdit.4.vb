@@ -45,7 +45,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 End If
             End If
             If blnFound = False Then
-                mobjItem2.FindViaCALRODORLogic(TxtEnteredData.Text, "None")
+                mobjItem2.FindViaDACLogic(TxtEnteredData.Text, "None")
                 If mobjItem2.strItem.Trim.Length > 0 Then
                     ' Answering anything but Yes ends the lookup with "Item not found."; Yes
                     ' carries on and adds the entry under the typed number.

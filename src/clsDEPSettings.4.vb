@@ -251,12 +251,12 @@ Partial Public Class clsDEPSettings
             mblnAllowUnit4 = value
         End Set
     End Property
-    Public Property blnCALRODORConnect() As Boolean
+    Public Property blnDACConnect() As Boolean
         Get
-            Return mblnCALRODORConnect
+            Return mblnDACConnect
         End Get
         Set(ByVal value As Boolean)
-            mblnCALRODORConnect = value
+            mblnDACConnect = value
         End Set
     End Property
     Public Property strDCSite() As String
@@ -283,12 +283,12 @@ Partial Public Class clsDEPSettings
             mstrDCPass = value
         End Set
     End Property
-    Public Property blnCALRODOROffice() As Boolean
+    Public Property blnDACOffice() As Boolean
         Get
-            Return mblnCALRODOROffice
+            Return mblnDACOffice
         End Get
         Set(ByVal value As Boolean)
-            mblnCALRODOROffice = value
+            mblnDACOffice = value
         End Set
     End Property
     Public Property blnCompanyWeb() As Boolean
@@ -355,12 +355,12 @@ Partial Public Class clsDEPSettings
             mblnProductCatalog = value
         End Set
     End Property
-    Public Property blnCALRODORClasses() As Boolean
+    Public Property blnDACClasses() As Boolean
         Get
-            Return mblnCALRODORClasses
+            Return mblnDACClasses
         End Get
         Set(ByVal value As Boolean)
-            mblnCALRODORClasses = value
+            mblnDACClasses = value
         End Set
     End Property
     Public Property strCatsToExclude() As String

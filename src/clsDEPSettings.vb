@@ -179,10 +179,10 @@ Partial Public Class clsDEPSettings
         End Get
     End Property
 
-    Private mobjHostServer As clsSELTAVOHostServer
-    Public ReadOnly Property objHostServer() As clsSELTAVOHostServer
+    Private mobjHostServer As clsCDRHostServer
+    Public ReadOnly Property objHostServer() As clsCDRHostServer
         Get
-            If mobjHostServer Is Nothing Then mobjHostServer = New clsSELTAVOHostServer()
+            If mobjHostServer Is Nothing Then mobjHostServer = New clsCDRHostServer()
 
             objHostServer = mobjHostServer
         End Get

@@ -104,7 +104,7 @@ Public Class ClsPDFSharp
     Private mstrFooterPageOf As String = "Page {0} of {1}"
 
     'Index settings.
-    Private mobjSheet As ClsSELTAVOLabelSheet
+    Private mobjSheet As clsCDRLabelSheet
     ''' <summary>
     ''' Inch values. The sng properties multiply them by msngDPI to get points, and
     ''' SetOrientation and SetPageSize change them.
@@ -895,12 +895,12 @@ Public Class ClsPDFSharp
 
     '   Label Sheet:  NOTE THE DRAW does not take INCH measurements, only measurement in points which are "72" to the inch.
 
-    Public Property ObjSheet() As ClsSELTAVOLabelSheet
+    Public Property ObjSheet() As clsCDRLabelSheet
         Get
             SetSheetProperties()            'dont't really use any properties, but need to set the object values from the object
             Return mobjSheet
         End Get
-        Set(ByVal value As ClsSELTAVOLabelSheet)
+        Set(ByVal value As clsCDRLabelSheet)
             mobjSheet = value
         End Set
     End Property

@@ -713,7 +713,7 @@ Public Class diaDEPLabels
                 End If
             End If
             If Not blnLoaded Then
-                mobjItem2.FindViaCALRODORLogic(txtItem.Text, "None")
+                mobjItem2.FindViaDACLogic(txtItem.Text, "None")
                 If mobjItem2.strItem.Trim.Length > 0 Then
                     ' The "Not in File" text marks an item the search could not find.
                     If mobjItem2.strItem = "Not in File" Then

@@ -25,7 +25,7 @@ Public Class frmDEPCollection
         Private mstrError As String = ""
 
     'Barcodes collected from the scanner
-    Private mclsBarCodes As clsSELTAVOBarcodes
+    Private mclsBarCodes As clsCDRBarcodes
     ''' <summary>
     ''' Stays -1 until a test or clear reads the port box.
     ''' </summary>
@@ -57,7 +57,7 @@ Public Class frmDEPCollection
         Try
 
             'Set form fonts
-            Dim clsFonts As New clsSELTAVOControls(Me)
+            Dim clsFonts As New clsCDRControls(Me)
 
             'Initialize tablet functions
             InitTabletEvents()
@@ -139,7 +139,7 @@ Public Class frmDEPCollection
             If mclsBarCodes Is Nothing Then
 
                 ' Created only once, so later loads keep the existing collection.
-                mclsBarCodes = New clsSELTAVOBarcodes
+                mclsBarCodes = New clsCDRBarcodes
 
             End If
 

@@ -113,7 +113,7 @@ Partial Public Class frmDEPOrderEdit
                 cboWarehouse.Visible = False
             End If
 
-            If Not objSettings.blnCALRODOROffice Then
+            If Not objSettings.blnDACOffice Then
                 ' Tabs are removed rather than hidden, so they cannot be reached by tab navigation
                 ' either.
                 Me.TabControl1.TabPages.Remove(TabPage3)
@@ -123,7 +123,7 @@ Partial Public Class frmDEPOrderEdit
 
             ' The send tab stays only if at least one of e-mail, connect, web or Infobate is
             ' enabled.
-            If Not objSettings.blnCompanyEmail AndAlso Not objSettings.blnCALRODORConnect AndAlso Not objSettings.blnCompanyWeb AndAlso Not objSettings.blnInfobate Then
+            If Not objSettings.blnCompanyEmail AndAlso Not objSettings.blnDACConnect AndAlso Not objSettings.blnCompanyWeb AndAlso Not objSettings.blnInfobate Then
                 Me.TabControl1.TabPages.Remove(TabPage2)
             End If
 
@@ -205,7 +205,7 @@ Partial Public Class frmDEPOrderEdit
             End Try
 
             Try
-                grpDC.Visible = objSettings.blnCALRODORConnect
+                grpDC.Visible = objSettings.blnDACConnect
                 lblDCSite.Text = strDCSite
                 lblDCUser.Text = strDCUser
             Catch ex As Exception
@@ -237,7 +237,7 @@ Partial Public Class frmDEPOrderEdit
             End Try
 
             Try
-                btnDORefresh.Enabled = objSettings.blnCALRODOROffice
+                btnDORefresh.Enabled = objSettings.blnDACOffice
                 LoadDOGrid()
             Catch ex As Exception
                 btnDORefresh.Enabled = False

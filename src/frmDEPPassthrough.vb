@@ -11,7 +11,7 @@ Public Class frmDEPPassthrough
     Private mobjUPC As New clsDEPUpc
     Private mobjItem As clsDEPItem
     Private mobjSelItems As New clsDEPSelItems
-    Private mclsBarCodes As clsSELTAVOBarcodes
+    Private mclsBarCodes As clsCDRBarcodes
     ''' <summary>
     ''' Set from objSettings.strColDevPort in LoadCustomerUI through Val, so a non-numeric setting
     ''' gives port 0. It stays 0 when LoadCustomerUI never ran, as in salesman mode.
@@ -32,7 +32,7 @@ Public Class frmDEPPassthrough
             End If
 
             'Make sure the form fits.
-            Dim objControls As New clsSELTAVOControls(Me)
+            Dim objControls As New clsCDRControls(Me)
 
             'Check for tablet orientation
             InitTabletEvents()

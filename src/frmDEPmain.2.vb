@@ -77,8 +77,8 @@ Partial Public Class frmDEPmain
             If Not ftp.LoginAfterConnectOnly() Then Throw New Exception(ftp.LastErrorText)
             ' The folder comparison ignores case, and the upper-cased name is what gets sent to
             ' the server.
-            If ftp.GetCurrentRemoteDir().ToUpper() <> objSettings.strHostCALRODORFolder.ToUpper Then
-                ftp.ChangeRemoteDir(objSettings.strHostCALRODORFolder.ToUpper)
+            If ftp.GetCurrentRemoteDir().ToUpper() <> objSettings.strHostDACFolder.ToUpper Then
+                ftp.ChangeRemoteDir(objSettings.strHostDACFolder.ToUpper)
             End If
 
             ' OUT is relative to the folder selected above, so the steps must stay in this order.
@@ -192,7 +192,7 @@ Partial Public Class frmDEPmain
 
 #Region "DO Reports"
     Private Sub btnDOUpdate_Click(sender As System.Object, e As System.EventArgs)
-        If objSettings.blnCALRODOROffice Then
+        If objSettings.blnDACOffice Then
             Call InternalLoadDOReports()
         Else
             strMessageBox("The DO interface is not turned on.")
@@ -212,7 +212,7 @@ Partial Public Class frmDEPmain
 
             ' This is checked again because RefreshDOUI calls this method as well as the button
             ' does.
-            If objSettings.blnCALRODOROffice Then
+            If objSettings.blnDACOffice Then
                 If Not objSettings.objHostServer.ImportDOOGFile Then Throw New Exception(objSettings.objHostServer.strDOLog)
                 If Not objSettings.objHostServer.ImportDOHotListFiles Then Throw New Exception(objSettings.objHostServer.strDOLog)
                 If Not objSettings.objHostServer.ImportDOCustHistoryFiles Then Throw New Exception(objSettings.objHostServer.strDOLog)
@@ -240,7 +240,7 @@ Partial Public Class frmDEPmain
                 objSettings.objDatabase.ClearLog()
             End If
 
-            If objSettings.blnCALRODOROffice Then
+            If objSettings.blnDACOffice Then
                 btnDOUpdate.Visible = True
                 lblDOHdr.Visible = True
                 lblDODate.Visible = True
@@ -263,7 +263,7 @@ Partial Public Class frmDEPmain
             End If
 
 
-            If objSettings.blnCALRODOROffice Then
+            If objSettings.blnDACOffice Then
                 If blnRefreshDO Then
                     ' The automatic reload runs before the colours below are set.
                     If mblnAutoLoadFiles Then InternalLoadDOReports()

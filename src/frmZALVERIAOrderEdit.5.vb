@@ -518,7 +518,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                             strInvalidItems += .barCodes(i).barcode & "  " & .barCodes(i).readableSymbology & "  Unit Changed for " & objItem.strItemNum & "  " & objItem.strItem
                         Case Else
                             'If the code doesn't start with Q or U, then it is an item. 
-                            objItem.FindViaCALRODORLogic(strScanCode, strSymbology)
+                            objItem.FindViaDACLogic(strScanCode, strSymbology)
                             ' A failed lookup is only recorded; AddScanToOrder below still tries
                             ' to add the line.
                             If Not objSQLScanner.AddScanWithItem(i, strScanCode, strSymbology, objItem.strItemNum) Then

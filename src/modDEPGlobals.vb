@@ -6,7 +6,7 @@ Module modDEPGlobals
     Public Const gintFormMarginX As Integer = 20
     Public Const gintFormMarginY As Integer = 90
     Public gobjSettings As clsDEPSettings    'global settings file
-    Private gobjEvents As clsSELTAVOEvents    'global events file
+    Private gobjEvents As clsCDREvents    'global events file
 
     Private gstrError As String = ""
     Private mstrError As String = ""
@@ -43,10 +43,10 @@ Module modDEPGlobals
         End Get
     End Property
 
-    Public ReadOnly Property objEvents As clsSELTAVOEvents
+    Public ReadOnly Property objEvents As clsCDREvents
         Get
             If gobjEvents Is Nothing Then
-                gobjEvents = New clsSELTAVOEvents
+                gobjEvents = New clsCDREvents
             End If
             Return gobjEvents
         End Get
@@ -512,11 +512,11 @@ Module modDEPGlobals
     End Function
 
     'Formats for proper display on SELTAVO phone screen
-    Public Function FormatSELTAVONumber(ByVal pstr As String, ByVal pintDec As Integer, ByVal pblnZeroFill As Boolean) As String
+    Public Function FormatCDRNumber(ByVal pstr As String, ByVal pintDec As Integer, ByVal pblnZeroFill As Boolean) As String
         Try
             ' Always gives two decimals. Val reads the leading number, so "12.5" gives "12.50" and
             ' non-numeric text gives "0.00".
-            FormatSELTAVONumber = String.Format("{0:0.00}", Val(pstr))
+            FormatCDRNumber = String.Format("{0:0.00}", Val(pstr))
         Catch ex As Exception
             Return pstr
         End Try
