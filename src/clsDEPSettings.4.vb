@@ -493,6 +493,14 @@ Partial Public Class clsDEPSettings
             mstrDefaultWarehouse = value
         End Set
     End Property
+    ''' <summary>
+    ''' The index of the selected (default) warehouse in the warehouse list, 0 when it is not listed.
+    ''' </summary>
+    ReadOnly Property inteSelWhse() As Integer
+        Get
+            Return Math.Max(0, Array.IndexOf((mstrWarehouses & "").Split(","), mstrDefaultWarehouse))
+        End Get
+    End Property
     Public Property blnMultipleWarehouse() As Boolean
         Get
             Return mblnMultipleWarehouse

@@ -124,7 +124,7 @@ End Class
 Public Class clsPDFDataItem2
 
     Private mintIndex As Integer = 1
-    Private minteType As enumType = enumType.inteText
+    Private minteType As enumPDFType2 = enumPDFType2.inteTypeText
     Private mimgImage As PdfSharp.Drawing.XImage
     Private mstrBCType As String = ""
     Private mstrText As String = ""
@@ -145,18 +145,6 @@ Public Class clsPDFDataItem2
             mintIndex = value
         End Set
     End Property
-
-    ''' <summary>
-    ''' The enum is private, so callers read and write the kind through inteType as a plain Integer:
-    ''' 0 text, 1 image, 2 line, 3 box. inteCount is 4.
-    ''' </summary>
-    Private Enum enumType
-        inteText
-        inteImage
-        inteLine
-        inteBox
-        inteCount
-    End Enum
 
     ''' <summary>
     ''' The setter accepts any Integer with no range check.
@@ -270,3 +258,15 @@ Public Class clsPDFDataItem2
     End Property
 
 End Class
+
+''' <summary>
+''' The kind of a page item, read and written through clsPDFDataItem2.inteType as a plain Integer:
+''' 0 text, 1 image, 2 line, 3 box. inteCount is 4.
+''' </summary>
+Public Enum enumPDFType2
+    inteTypeText
+    inteTypeImage
+    inteTypeLine
+    inteTypeBox
+    inteCount
+End Enum

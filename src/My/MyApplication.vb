@@ -11,6 +11,10 @@ Namespace My
             End Try
         End Sub
 
+        Private Sub MyApplication_Startup(sender As Object, e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
+            clsPDFFontResolver.Install()
+        End Sub
+
         Private Sub MyApplication_NetworkAvailabilityChanged(sender As Object, e As Microsoft.VisualBasic.Devices.NetworkAvailableEventArgs) Handles Me.NetworkAvailabilityChanged
         End Sub
 
