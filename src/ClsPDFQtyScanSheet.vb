@@ -18,7 +18,7 @@ Public Class ClsPDFQtyScanSheet
         Try
 
             'Delete the file if it does exist
-            If IO.File.Exists(pstrPathFile) Then IO.File.Delete(pstrPathFile)
+            If System.IO.File.Exists(pstrPathFile) Then System.IO.File.Delete(pstrPathFile)
 
             ''******************************************************************************
             SetSinglePageLayout()                   'Only one page of barcodes

@@ -693,7 +693,17 @@ Public Class frmDEPPassthrough
     Private Function FindItemInSelItems(ByVal pstrBarcode As String, ByVal pstrUnit As String, ByRef pobjItem As clsDEPSelItem) As Boolean
         Try
             Dim objItem As New clsDEPSelItem
-            Return False
+            For x As Integer = 1 To mobjSelItems.intCount
+                If mobjSelItems.Item(x).strItemNum = pstrBarcode Then
+                    pobjItem = mobjSelItems.Item(x)
+                    Return True
+                End If
+            Next
+            'Not in the list yet, so it becomes a new line
+            objItem.strItemNum = pstrBarcode
+            mobjSelItems.Add(objItem)
+            pobjItem = objItem
+            Return True
         Catch ex As Exception
             mstrError = ex.Message
             Return False
