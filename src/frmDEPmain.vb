@@ -75,7 +75,7 @@ Partial Public Class frmDEPmain
     ''' </summary>
     Private WithEvents mobjHost As clsCDRHostServer
     Private WithEvents mobjSQLOrders As clsSQLOrders
-    Dim mstrFTPLicense As String = "YOUR-CHILKAT-UNLOCK-CODE"
+    Dim mstrFTPLicense As String
     Dim mstrSelOrderNo As String
     Dim mintSelOrderRow As Integer
     Dim mintSelOrderCol As Integer
