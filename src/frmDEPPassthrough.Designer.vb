@@ -86,7 +86,7 @@ Partial Class frmDEPPassthrough
         Me.Label4.Name = "Label4"
         Me.Label4.Size = New System.Drawing.Size(391, 84)
         Me.Label4.TabIndex = 1
-        Me.Label4.Text = "When checked, a Print button is available on the Order Edit screen."
+        Me.Label4.Text = resources.GetString("Label4.Text")
         '
         'btnHelp
         '
@@ -143,7 +143,7 @@ Partial Class frmDEPPassthrough
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(393, 106)
         Me.Label3.TabIndex = 0
-        Me.Label3.Text = "Retrieve reads the scans from the collection device and saves them as one order. Send also sends the order; Clear clears the device afterwards."
+        Me.Label3.Text = resources.GetString("Label3.Text")
         '
         'chkClear
         '
@@ -356,7 +356,7 @@ Partial Class frmDEPPassthrough
         Me.Label6.Name = "Label6"
         Me.Label6.Size = New System.Drawing.Size(392, 95)
         Me.Label6.TabIndex = 0
-        Me.Label6.Text = "Print a sheet of quantity barcodes to scan after an item. Check Delete and Recreate to build the sheet again."
+        Me.Label6.Text = resources.GetString("Label6.Text")
         '
         'btnPrint
         '
@@ -392,6 +392,7 @@ Partial Class frmDEPPassthrough
         Me.Controls.Add(Me.grpRetrieve)
         Me.Controls.Add(Me.grpMessages)
         Me.Controls.Add(Me.GroupBox2)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.Name = "frmDEPPassthrough"
         Me.Text = "DAC Express - Passthrough"
