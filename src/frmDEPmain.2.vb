@@ -110,7 +110,7 @@ Partial Public Class frmDEPmain
     ''' File info is recorded only when an alt price filename is configured. Counts are reloaded
     ''' before the labels are redrawn.
     ''' </summary>
-    Private Sub mobjHost_UpdateAltPriceUI()
+    Private Sub mobjHost_UpdateAltPriceUI() Handles mobjHost.UpdateAltPriceUI
         If objSettings.strAltPriceFilename.Trim.Length > 0 Then
             If Not objSettings.objDatabase.UpdateFileInfo(objSettings.strAltPriceFilename) Then
                 MsgBox(objSettings.objDatabase.strLog)
@@ -191,7 +191,7 @@ Partial Public Class frmDEPmain
 #End Region
 
 #Region "DO Reports"
-    Private Sub btnDOUpdate_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnDOUpdate_Click(sender As System.Object, e As System.EventArgs) Handles btnDOUpdate.Click
         If objSettings.blnDACOffice Then
             Call InternalLoadDOReports()
         Else
@@ -414,7 +414,7 @@ Partial Public Class frmDEPmain
     ''' Uses the same version and account gates as sending, but only writes the file. Orders are not
     ''' described as moved to history here.
     ''' </summary>
-    Private Sub BtnCreateFileOnly_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub BtnCreateFileOnly_Click(sender As System.Object, e As System.EventArgs) Handles btnCreateFileOnly.Click
         Dim blnHasOrders As Boolean
 
         Try

@@ -125,4 +125,107 @@ Partial Public Class frmDEPmain
         End Try
     End Sub
 
+#Region "Host Files"
+    Private Sub btnCustUpdate_Click(sender As System.Object, e As System.EventArgs) Handles btnCustUpdate.Click
+        InternalImport(Function() objSettings.objHostServer.ImportCustomerFile, "Downloading Customer File...")
+    End Sub
+    ''' <summary>
+    ''' Products bring their classes with them when classes are in use.
+    ''' </summary>
+    Private Sub btnItemUpdate_Click(sender As System.Object, e As System.EventArgs) Handles btnItemUpdate.Click
+        InternalImport(Function() objSettings.objHostServer.ImportItemFile AndAlso (Not objSettings.blnDACClasses OrElse objSettings.objHostServer.ImportClassFile), "Downloading Product File...")
+    End Sub
+    Private Sub btnScanUpdate_Click(sender As System.Object, e As System.EventArgs) Handles btnScanUpdate.Click
+        InternalImport(Function() objSettings.objHostServer.ImportScanFile, "Downloading UPC File...")
+    End Sub
+    Private Sub btnPriceUpdate_Click(sender As System.Object, e As System.EventArgs) Handles btnPriceUpdate.Click
+        InternalLoadPrice()
+    End Sub
+    Private Sub btnUpdateAll_Click(sender As System.Object, e As System.EventArgs) Handles btnUpdateAll.Click
+        If InternalImport(Function() objSettings.objHostServer.ImportAllDATFiles(True, True, objSettings.blnDACClasses, True, objSettings.blnShowPricing), "Downloading All Files...") _
+            AndAlso objSettings.blnShowPricing AndAlso objSettings.strAltPriceFilename.Trim.Length > 0 Then objSettings.objHostServer.ImportAltPriceFile()
+    End Sub
+
+    ''' <summary>
+    ''' Runs one host import after checking the connection; what the host logged goes to the notes.
+    ''' </summary>
+    Private Function InternalImport(pfnImport As Func(Of Boolean), pstrMessage As String) As Boolean
+        Try
+            Cursor = Cursors.WaitCursor
+            If Not RefreshCnn() Then Throw New Exception("Connection could not be established.")
+            strMessage(pstrMessage)
+            Dim blnResult As Boolean = pfnImport()
+            strMessage(objSettings.objHostServer.strHostLog)
+            If Not blnResult Then Throw New Exception(objSettings.objHostServer.strError)
+            Return True
+        Catch ex As Exception
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
+            Return False
+        Finally
+            Cursor = Cursors.Arrow
+        End Try
+    End Function
+
+    Private Sub mobjHost_UpdateCustomerUI() Handles mobjHost.UpdateCustomerUI
+        UpdateFileUI(objSettings.strCustFile)
+    End Sub
+    Private Sub mobjHost_UpdateItemUI() Handles mobjHost.UpdateItemUI
+        UpdateFileUI(objSettings.strItemFile)
+    End Sub
+    Private Sub mobjHost_UpdateClassUI() Handles mobjHost.UpdateClassUI
+        UpdateFileUI(objSettings.strClassFile)
+    End Sub
+    Private Sub mobjHost_UpdateScanUI() Handles mobjHost.UpdateScanUI
+        UpdateFileUI(objSettings.strScanFile)
+    End Sub
+    Private Sub mobjHost_UpdatePriceUI() Handles mobjHost.UpdatePriceUI
+        UpdateFileUI(objSettings.strPriceFilename)
+    End Sub
+    ''' <summary>
+    ''' Records the imported file's details, as mobjHost_UpdateAltPriceUI does, and redraws.
+    ''' </summary>
+    Private Sub UpdateFileUI(pstrFilename As String)
+        If Not objSettings.objDatabase.UpdateFileInfo(pstrFilename) Then
+            strMessage(objSettings.objDatabase.strLog, 1)
+            objSettings.objDatabase.ClearLog()
+        End If
+        RefreshUI()
+    End Sub
+#End Region
+
+#Region "Connection"
+    Private Sub btnTestCnn_Click(sender As System.Object, e As System.EventArgs) Handles btnTestCnn.Click
+        Dim blnOnline As Boolean = objSettings.objHostServer.TestDeviceCnn()
+        If blnOnline Then
+            strMessage("Connection verified.")
+        Else
+            strMessage(objSettings.objHostServer.strError, 1)
+        End If
+        DisplayCnnStatus(blnOnline)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the host settings to change and save, then runs the host tests and reports each.
+    ''' </summary>
+    Private Sub HostConnectToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles HostConnectToolStripMenuItem.Click
+        Dim frm As New frmDEPInitialSettings
+        frm.ShowDialog()
+        Dim blnOnline As Boolean = True
+        Dim objHost As clsCDRHostServer = objSettings.objHostServer
+        For Each objTest As KeyValuePair(Of String, Func(Of Boolean)) In New Dictionary(Of String, Func(Of Boolean)) From {
+                {"FTP connection", AddressOf objHost.TestFTPConnection},
+                {"Order folder", AddressOf objHost.TestRCVConnection},
+                {"Upload", AddressOf objHost.TestFTPUpload}}
+            If objTest.Value.Invoke() Then
+                strMessage(objTest.Key & ": OK")
+            Else
+                strMessage(objTest.Key & ": " & objHost.strError, 1)
+                blnOnline = False
+            End If
+        Next
+        DisplayCnnStatus(blnOnline)
+    End Sub
+#End Region
+
 End Class
