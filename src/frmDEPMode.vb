@@ -364,7 +364,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkAllowedCR_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkAllowedCR_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkAllowedCR.CheckedChanged
         Try
             mblnChanged = True
             objSettings.blnOrderTypesChanged = True
@@ -373,7 +373,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkAllowLabels_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkAllowLabels_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkAllowLabels.CheckedChanged
         Try
             mblnChanged = True
             objSettings.blnOrderTypesChanged = True
@@ -382,7 +382,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkAllowRetailInv_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkAllowRetailInv_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkAllowRetailInv.CheckedChanged
         Try
             mblnChanged = True
             objSettings.blnOrderTypesChanged = True
@@ -391,7 +391,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkAllowPrebooks_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkAllowPrebooks_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkAllowPrebooks.CheckedChanged
         Try
             mblnChanged = True
             objSettings.blnOrderTypesChanged = True
@@ -400,7 +400,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkUnit1_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkUnit1_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkUnit1.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -408,7 +408,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkUnit2_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkUnit2_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkUnit2.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -416,7 +416,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkUnit3_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkUnit3_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkUnit3.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -424,7 +424,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkUnit4_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkUnit4_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkUnit4.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -432,7 +432,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkAllowPriceChg_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkAllowPriceChg_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkAllowPriceChg.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -440,7 +440,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkAllowRoutes_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkAllowRoutes_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkAllowRoutes.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -448,7 +448,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkAllowPO_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkAllowPO_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkAllowPO.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -456,7 +456,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkMultipleWarehouse_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkMultipleWarehouse_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkMultipleWarehouse.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -464,7 +464,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkClearScanner_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkClearScanner_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkClearScanner.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -472,7 +472,7 @@ Public Class frmDEPMode
         End Try
     End Sub
 
-    Private Sub chkAutoUpdateFiles_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkAutoUpdateFiles_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkAutoUpdateFiles.CheckedChanged
         Try
             mblnChanged = True
         Catch ex As Exception
@@ -508,7 +508,7 @@ Public Class frmDEPMode
             strMessageBox(mstrError, 1)
         End Try
     End Sub
-    Private Sub chkAllowAutoLabels_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub chkAllowAutoLabels_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkAllowAutoLabels.CheckedChanged
         Try
             mblnChanged = True
             objSettings.blnAllowAutoLabels = chkAllowAutoLabels.Checked
