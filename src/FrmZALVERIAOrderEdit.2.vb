@@ -398,6 +398,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             ' index 0 is left in place.
             intDollarSign = strCustNum.IndexOf("($)")
             If intDollarSign > 0 Then strCustNum = strCustNum.Substring(0, intDollarSign)
+            strCustNum = strCustNum.Trim
 
             If objSettings.objCustomers.objSelCustomer Is Nothing Then objSettings.objCustomers.objSelCustomer = New clsSQLCustomer
 

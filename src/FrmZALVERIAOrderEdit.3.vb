@@ -257,6 +257,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 ' barcode, when one was returned.
                 If mobjItem2.strItemNum.Length > 0 Then
                     pstr = mobjItem2.strItemNum.Trim
+                    mstrItemUPC = pstr
                 End If
                 AddItemLineNew(pstr, 1)
                 FocusOnEnteredDataBox(pstr)

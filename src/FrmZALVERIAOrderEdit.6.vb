@@ -90,7 +90,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 dia10Key.Close()
 
                 dia10Key = Nothing
-            TxtEnteredData.Select(0, TxtEnteredData.Text.Length - 1)
+            TxtEnteredData.Select(0, TxtEnteredData.Text.Length)
             TxtEnteredData.Focus()
         Catch ex As Exception
             StrMessage(ex.Message, 0)
