@@ -330,6 +330,7 @@ Partial Class DiaZALVERIA10KeyLg
         Me.Controls.Add(Me.ChkUnit)
         Me.Controls.Add(Me.rtbTest)
         Me.Controls.Add(Me.Label1)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "DiaZALVERIA10KeyLg"
         Me.Text = "CALRODOR Express - 10 Key"
         Me.ResumeLayout(False)

@@ -272,6 +272,7 @@ Partial Class DiaZALVERIAQty
         Me.Controls.Add(Me.CboUnit)
         Me.Controls.Add(Me.BtnSSU)
         Me.Controls.Add(Me.btnEach)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "DiaZALVERIAQty"
         Me.Text = "DAC Express - Change Quantity"
         Me.ResumeLayout(False)

@@ -694,6 +694,7 @@ Partial Class FrmZALVERIAOrderEdit
         'PicAutoSave
         '
         Me.PicAutoSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.PicAutoSave.Image = CType(resources.GetObject("PicAutoSave.Image"), System.Drawing.Image)
         Me.PicAutoSave.Location = New System.Drawing.Point(31, 709)
         Me.PicAutoSave.Name = "PicAutoSave"
         Me.PicAutoSave.Size = New System.Drawing.Size(51, 27)
@@ -739,6 +740,7 @@ Partial Class FrmZALVERIAOrderEdit
         Me.Controls.Add(Me.PicAutoSave)
         Me.Controls.Add(Me.LblBattery)
         Me.Controls.Add(Me.LblMessage)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "FrmZALVERIAOrderEdit"
         Me.Text = "CALRODOR Express - Order Edit (v2)"
         Me.grpItemLines.ResumeLayout(False)

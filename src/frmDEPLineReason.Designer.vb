@@ -167,6 +167,7 @@ Partial Class frmDEPLineReason
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnSave)
         Me.Controls.Add(Me.grpCR)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.Name = "frmDEPLineReason"
         Me.Text = "Credit Reason"
