@@ -117,7 +117,7 @@ Partial Public Class frmDEPmain
 
         Application.DoEvents()
     End Sub
-    Private Sub LabelsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub LabelsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles LabelsToolStripMenuItem.Click
        Dim frmDEPLabels As New diaDEPLabels
 
        frmDEPLabels.ShowDialog()
@@ -136,7 +136,7 @@ Partial Public Class frmDEPmain
         mblnDisplayItemCount = Not mblnDisplayItemCount
     End Sub
     'used to select all orders in the grid
-    Private Sub RdoSelectAll_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RdoSelectAll_CheckedChanged(sender As Object, e As EventArgs) Handles RdoSelectAll.Click
         Try
             Dim intOrderID As String
 
@@ -169,7 +169,7 @@ Partial Public Class frmDEPmain
 
     End Sub
     'used to deselect all orders in the grid
-    Private Sub RdoClearAll_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RdoClearAll_CheckedChanged(sender As Object, e As EventArgs) Handles RdoClearAll.Click
         Try
 
             Dim intOrderID As String

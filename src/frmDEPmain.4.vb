@@ -10,6 +10,7 @@ Partial Public Class frmDEPmain
     Private Sub frmDEPmain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             mobjSQLOrders = New clsSQLOrders
+            dgOrders.ContextMenuStrip = mnuOrders
             mobjHost = objSettings.objHostServer
             ftp = New Ftp2
             mblnAutoLoadFiles = objSettings.blnAutoUpdateFiles
@@ -225,6 +226,152 @@ Partial Public Class frmDEPmain
             End If
         Next
         DisplayCnnStatus(blnOnline)
+    End Sub
+#End Region
+
+#Region "Orders Grid Selection"
+    ''' <summary>
+    ''' Keeps the order number of the grid's current row, as frmDEPTemplates does for its grid.
+    ''' </summary>
+    Private Function SelectOrder() As Boolean
+        Try
+            If dgOrders.Rows.Count = 0 Then Throw New Exception("There are no orders to select.")
+            If dgOrders.CurrentRow Is Nothing Then Throw New Exception("Select an order.")
+            mintSelOrderRow = dgOrders.CurrentRow.Index
+            mstrSelOrderNo = CStr(dgOrders.CurrentRow.Cells("OrderID").Value)
+            Return True
+        Catch ex As Exception
+            mstrError = ex.Message
+            Return False
+        End Try
+    End Function
+
+    Private Sub dgOrders_Enter(sender As Object, e As EventArgs) Handles dgOrders.Enter
+        strMessage("")
+        If dgOrders.Rows.Count > 0 AndAlso Not SelectOrder() Then strMessage(mstrError, 1)
+    End Sub
+
+    Private Sub dgOrders_KeyDown(sender As Object, e As KeyEventArgs) Handles dgOrders.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Enter
+                e.Handled = True
+                EditOrder()
+            Case Keys.Delete
+                e.Handled = True
+                DeleteOrder()
+        End Select
+    End Sub
+
+    Private Sub btnEdit_Click(sender As System.Object, e As System.EventArgs) Handles btnEdit.Click, EditToolStripMenuItem.Click
+        EditOrder()
+    End Sub
+
+    Private Sub DeleteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
+        DeleteOrder()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the selected order in the order screen that btnNew_Click would choose.
+    ''' </summary>
+    Private Sub EditOrder()
+        Dim frm As Object = Nothing
+        Try
+            strMessage("")
+            If Not SelectOrder() Then Throw New Exception(mstrError)
+
+            If Not objSettings.objSelOrder Is Nothing Then
+                objSettings.objSelOrder.Cleanup()
+                objSettings.objSelOrder = Nothing
+            End If
+            objSettings.objSelOrder = New ClsSQLOrder
+            If objSettings.blnOrdEntryV2 Then
+                frm = New FrmZALVERIAOrderEdit
+            Else
+                frm = New frmDEPOrderEdit
+            End If
+            frm.Dialog_Load(mstrSelOrderNo)
+
+            If Not LoadGrid() Then Throw New Exception(mstrError)
+        Catch ex As Exception
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the selected order after the user confirms it.
+    ''' </summary>
+    Private Sub DeleteOrder()
+        Try
+            strMessage("")
+            If Not SelectOrder() Then Throw New Exception(mstrError)
+
+            If MsgBox("Are you sure you want to delete order " & mstrSelOrderNo & "?  Click OK to delete it, Cancel to return without deleting.",
+                      vbOKCancel, gstrAppName & " - Delete Order?") = MsgBoxResult.Ok Then
+                If Not mobjSQLOrders.DeleteOrder(CInt(mstrSelOrderNo)) Then Throw New Exception(mobjSQLOrders.strError)
+                strMessage("Deleted Order: " & mstrSelOrderNo)
+            End If
+
+            If Not LoadGrid() Then Throw New Exception(mstrError)
+        Catch ex As Exception
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
+        End Try
+    End Sub
+#End Region
+
+#Region "Menus"
+    Private Sub InitialSettingsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles InitialSettingsToolStripMenuItem.Click
+        Dim frm As New frmDEPInitialSettings
+        frm.ShowDialog()
+        RefreshUI()
+    End Sub
+
+    Private Sub CollectionDeviceToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CollectionDeviceToolStripMenuItem.Click
+        Dim frm As New frmDEPCollection
+        frm.ShowDialog()
+    End Sub
+
+    Private Sub ModeSettingsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ModeSettingsToolStripMenuItem.Click
+        Dim frm As New frmDEPMode
+        frm.ShowDialog()
+        RefreshUI()
+    End Sub
+
+    Private Sub PassthroughToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles PassthroughToolStripMenuItem.Click
+        Dim frm As New frmDEPPassthrough
+        frm.ShowDialog()
+        RefreshUI()
+    End Sub
+
+    Private Sub ViewTemplatesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ViewTemplatesToolStripMenuItem.Click
+        Dim frm As New frmDEPTemplates
+        frm.ShowDialog()
+        LoadGrid()
+    End Sub
+
+    ''' <summary>
+    ''' Each numbered help item opens its PDF: the support copy first, else the installed one.
+    ''' </summary>
+    Private Sub HelpItem_Click(sender As System.Object, e As System.EventArgs) Handles GettingStartedToolStripMenuItem.Click, NewOrderToolStripMenuItem.Click,
+            CreditRequestToolStripMenuItem.Click, PrebookOrderToolStripMenuItem.Click, LabelBatchToolStripMenuItem.Click, RetailInventoryToolStripMenuItem.Click
+        Dim strName As String = CType(sender, ToolStripMenuItem).Name.Replace("ToolStripMenuItem", "").Replace("GettingStarted", "Start")
+        Try
+            Try
+                System.Diagnostics.Process.Start(If(strName = "Start", gstrSupportPath, gstrSupportPath.Replace("Start.pdf", "ZALVERIA-" & strName & ".pdf")))
+            Catch exH As Exception
+                Dim strHelpFile As String = objSettings.strInstallPath & "DEPHelp\DEP" & strName & ".pdf"
+                If Not System.IO.File.Exists(strHelpFile) Then Throw New Exception("Help file has not been installed.")
+                System.Diagnostics.Process.Start(strHelpFile)
+            End Try
+        Catch ex As Exception
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
+        End Try
+    End Sub
+
+    Private Sub AboutToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AboutToolStripMenuItem.Click
+        MsgBox(gstrAppName & vbCrLf & "Version " & gstrVersion, MsgBoxStyle.Information, "About " & gstrAppName)
     End Sub
 #End Region
 
