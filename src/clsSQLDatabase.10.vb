@@ -619,7 +619,7 @@ Partial Public Class clsSQLDatabase
                             End Select
 
                             Try
-                                strSQL = CleanUpCustSQL(strSQL)
+                                strSQL = strSQL.Replace(":ARB", "0").Replace(":LPD", "0").Replace(":LPA", "0")
                                 objCmd.CommandText = strSQL
                                 objCmd.ExecuteNonQuery()
                                 mintCustLines += 1

@@ -713,7 +713,7 @@ Public Class clsSQLOrders
 		End Try
 		Return blnReturn
 	End Function
-	Private Function CreateTOGrid() As Boolean
+	Public Function LoadTemplateOrders() As Boolean
 		Dim blnReturn As Boolean = False
 
 		Dim strSQL As String = ""
