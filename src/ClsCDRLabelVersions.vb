@@ -635,4 +635,113 @@ Public Class ClsCDRLabelVersions
     End Function
 
 
+    ''' <summary>
+    ''' Empties the label tables, fields first, so InitLabelSheetsAndVersions can write the
+    ''' built-in sheets and versions again.
+    ''' </summary>
+    Public Function DropLabelSheetsAndVersions() As Boolean
+        Dim blnRetVal As Boolean = False
+
+        Try
+            Using _TmpCn As New SQLiteConnection(strConn)
+                _TmpCn.Open()
+                Dim _TmpCmd As SQLiteCommand = _TmpCn.CreateCommand()
+                _TmpCmd.CommandText = "DELETE FROM LabelVersionData; DELETE FROM LabelVersions; DELETE FROM LabelSheets;"
+                _TmpCmd.ExecuteNonQuery()
+                _TmpCmd.Dispose()
+            End Using
+            AddToLog(" Label sheets and versions dropped")
+            blnRetVal = True
+        Catch ex As Exception
+            strError = ex.Message
+            AddToLog(" *** : DropLabelSheetsAndVersions " & strError)
+            blnRetVal = False
+        End Try
+        Return blnRetVal
+
+    End Function
+
+    ''' <summary>
+    ''' Writes the built-in sheets to LabelSheets and adds under each the layout versions made for
+    ''' its label size. Stops at the first failure and leaves its message in strError.
+    ''' </summary>
+    Public Function InitLabelSheetsAndVersions() As Boolean
+        Dim blnRetVal As Boolean = False
+        Dim objSheet As ClsCDRLabelSheet
+
+        Try
+            objSheet = New ClsCDRLabelSheet
+            objSheet.LoadCALRODOR4x13Sheet()
+            AddSheetAndVersions(objSheet, AddressOf AddRSLVersion1, AddressOf AddRSLVersion2, AddressOf AddRSLVersion3, AddressOf AddRSLVersion4,
+                                AddressOf AddRSLVersion5, AddressOf AddRSLVersion6, AddressOf AddRSLVersion7, AddressOf AddRSLVersion8,
+                                AddressOf AddRSLVersion9, AddressOf AddRSLVersionA)
+            objSheet = New ClsCDRLabelSheet
+            objSheet.LoadCALRODOR1UP118by178()
+            AddSheetAndVersions(objSheet, AddressOf AddRSL1UP118by178)
+            objSheet = New ClsCDRLabelSheet
+            objSheet.LoadCALRODOR1UP2by1pt125()
+            AddSheetAndVersions(objSheet, AddressOf AddRSL1UP2by1pt125)
+            objSheet = New ClsCDRLabelSheet
+            objSheet.LoadCALRODOR4x8Sheet()
+            AddSheetAndVersions(objSheet, AddressOf AddRSLRedRetail, AddressOf AddRSLWithLogo)
+            objSheet = New ClsCDRLabelSheet
+            objSheet.LoadCALRODOR4x8Sheetb()
+            AddSheetAndVersions(objSheet, AddressOf AddRSLRedRetailb)
+            objSheet = New ClsCDRLabelSheet
+            objSheet.LoadLetterAvery5160()
+            AddSheetAndVersions(objSheet, AddressOf AddAvery5160UPCAv1, AddressOf AddRSLAvery5160)
+            objSheet = New ClsCDRLabelSheet
+            objSheet.LoadCALRODOR2x5Sheet()
+            AddSheetAndVersions(objSheet, AddressOf AddRSLWithImage)
+            AddToLog(" Label sheets and versions initialized")
+            blnRetVal = True
+        Catch ex As Exception
+            strError = ex.Message
+            AddToLog(" *** : InitLabelSheetsAndVersions " & strError)
+            blnRetVal = False
+        End Try
+        Return blnRetVal
+
+    End Function
+
+    ''' <summary>
+    ''' Inserts one LabelSheets row from the sheet's values, then calls each version adder with the
+    ''' new SheetID and the label width in pixels. Reading strConn also sets the connection the
+    ''' adders use.
+    ''' </summary>
+    Private Sub AddSheetAndVersions(pobjSheet As ClsCDRLabelSheet, ParamArray pfnAddVersions() As Func(Of Integer, Single, Boolean))
+        Dim intSheetID As Integer
+
+        Using _TmpCn As New SQLiteConnection(strConn)
+            _TmpCn.Open()
+            Dim _TmpCmd As SQLiteCommand = _TmpCn.CreateCommand()
+            _TmpCmd.CommandText = "INSERT INTO LabelSheets (Name, Description, PHInches, PWInches, PMTopInches, PMBotInches, PMLeftInches, PMRightInches, " &
+                "LabHInches, LabWInches, PageRows, PageColumns, RowSpacing, ColSpacing, ShowLabelMargins, ShowPageMargin) " &
+                "VALUES (@Name, @Description, @PH, @PW, @PMTop, @PMBot, @PMLeft, @PMRight, @LabH, @LabW, @Rows, @Cols, @RowSp, @ColSp, @ShowLab, @ShowPage); " &
+                "SELECT last_insert_rowid()"
+            _TmpCmd.Parameters.AddWithValue("@Name", pobjSheet.StrName)
+            _TmpCmd.Parameters.AddWithValue("@Description", pobjSheet.StrDescription)
+            _TmpCmd.Parameters.AddWithValue("@PH", pobjSheet.SngPgHeight)
+            _TmpCmd.Parameters.AddWithValue("@PW", pobjSheet.SngPgWidth)
+            _TmpCmd.Parameters.AddWithValue("@PMTop", pobjSheet.SngMarTop)
+            _TmpCmd.Parameters.AddWithValue("@PMBot", pobjSheet.SngMarBottom)
+            _TmpCmd.Parameters.AddWithValue("@PMLeft", pobjSheet.SngMarLeft)
+            _TmpCmd.Parameters.AddWithValue("@PMRight", pobjSheet.SngMarRight)
+            _TmpCmd.Parameters.AddWithValue("@LabH", pobjSheet.SngLabHeight)
+            _TmpCmd.Parameters.AddWithValue("@LabW", pobjSheet.SngLabWidth)
+            _TmpCmd.Parameters.AddWithValue("@Rows", pobjSheet.IntRows)
+            _TmpCmd.Parameters.AddWithValue("@Cols", pobjSheet.IntCols)
+            _TmpCmd.Parameters.AddWithValue("@RowSp", pobjSheet.SngRowSpace)
+            _TmpCmd.Parameters.AddWithValue("@ColSp", pobjSheet.SngColSpace)
+            _TmpCmd.Parameters.AddWithValue("@ShowLab", pobjSheet.BlnPrintLabelMargin)
+            _TmpCmd.Parameters.AddWithValue("@ShowPage", pobjSheet.BlnPrintPageMargin)
+            intSheetID = CInt(_TmpCmd.ExecuteScalar())
+            _TmpCmd.Dispose()
+        End Using
+
+        For Each fnAddVersion As Func(Of Integer, Single, Boolean) In pfnAddVersions
+            If fnAddVersion(intSheetID, pobjSheet.SngLabWidthPixels) = False Then Throw New Exception(strError)
+        Next
+    End Sub
+
 End Class

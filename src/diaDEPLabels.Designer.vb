@@ -21,7 +21,6 @@
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(diaDEPLabels))
         Me.TabControl1 = New System.Windows.Forms.TabControl()
         Me.TabPage1 = New System.Windows.Forms.TabPage()
         Me.picSheet = New System.Windows.Forms.PictureBox()
@@ -482,6 +481,7 @@
         'cboDisplayRetail
         '
         Me.cboDisplayRetail.FormattingEnabled = True
+        Me.cboDisplayRetail.Items.AddRange(New Object() {"Normal", "Blank", "Blank if Zero"})
         Me.cboDisplayRetail.Location = New System.Drawing.Point(126, 26)
         Me.cboDisplayRetail.Name = "cboDisplayRetail"
         Me.cboDisplayRetail.Size = New System.Drawing.Size(227, 21)
@@ -610,7 +610,6 @@
         Me.Controls.Add(Me.TableLayoutPanel1)
         Me.Controls.Add(Me.lblMessage)
         Me.Controls.Add(Me.TabControl1)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.Name = "diaDEPLabels"
         Me.Text = "CALRODOR Express - Labels"

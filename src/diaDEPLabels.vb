@@ -53,7 +53,7 @@ Public Class diaDEPLabels
             lblMessage.Text = mstrError
         End Try
     End Sub
-    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
 
@@ -354,6 +354,10 @@ Public Class diaDEPLabels
             Return False
         End Try
     End Function
+    Private Sub DiaDEPLabels_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' The choices are kept for the next time the dialog opens, where LoadFromXML reads them.
+        SaveToXML()
+    End Sub
 #Region "Private Sub RefreshUI()"
     ''' <summary>
     ''' The order matters. Checking chkSortCustNum refills cboCusts through its CheckedChanged
