@@ -21,6 +21,7 @@
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(diaDEPLabels))
         Me.TabControl1 = New System.Windows.Forms.TabControl()
         Me.TabPage1 = New System.Windows.Forms.TabPage()
         Me.picSheet = New System.Windows.Forms.PictureBox()
@@ -610,6 +611,7 @@
         Me.Controls.Add(Me.TableLayoutPanel1)
         Me.Controls.Add(Me.lblMessage)
         Me.Controls.Add(Me.TabControl1)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.Name = "diaDEPLabels"
         Me.Text = "CALRODOR Express - Labels"

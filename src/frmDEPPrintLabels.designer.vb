@@ -22,6 +22,7 @@ Partial Class FrmDEPPrintLabels
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmDEPPrintLabels))
         Me.btnPrint = New System.Windows.Forms.Button()
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
         Me.grpItemDetails = New System.Windows.Forms.GroupBox()
@@ -227,6 +228,7 @@ Partial Class FrmDEPPrintLabels
         Me.Controls.Add(Me.btnPrint)
         Me.Controls.Add(Me.btnHelp)
         Me.Controls.Add(Me.GroupBox3)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.Name = "frmDEPPrintLabels"
         Me.Text = "CALRODOR Express - Print Labels"
