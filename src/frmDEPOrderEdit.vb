@@ -26,6 +26,10 @@ Partial Public Class frmDEPOrderEdit
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     Friend WithEvents chkShowAll As System.Windows.Forms.CheckBox
     Friend WithEvents cboClass As System.Windows.Forms.ComboBox
     Friend WithEvents chkSortByNum As System.Windows.Forms.CheckBox
