@@ -89,23 +89,23 @@ Partial Public Class clsSQLDatabase
         "CREATE TABLE IF NOT EXISTS LabelVersions (VersionID INTEGER PRIMARY KEY, SheetID INTEGER, Type TEXT, Name TEXT)",
         "CREATE TABLE IF NOT EXISTS LabelVersionData (VersionID INTEGER, Field TEXT, Loc INTEGER, XPos NUMERIC, YPos NUMERIC, " &
             "Font TEXT, FontSize NUMERIC, FontColor TEXT, Width NUMERIC, Height NUMERIC, Bold TEXT, Align TEXT)",
-        "CREATE VIEW IF NOT EXISTS COGrid AS SELECT O.Status AS Selected, O.Slsrep AS SR, O.CustNum, C.Customer, O.OrderID, " &
+        "CREATE VIEW IF NOT EXISTS COGrid AS SELECT O.Status AS Selected, O.Slsrep AS SR, O.CustNum, ifnull(C.Customer,'') AS Customer, O.OrderID, " &
             "O.CreateDt AS Created, O.Type, CASE O.Type WHEN 1 THEN 'Credit' WHEN 2 THEN 'Labels' WHEN 3 THEN 'Retail Inventory' " &
             "WHEN 4 THEN 'Pre-book' WHEN 5 THEN 'Template' ELSE 'Order' END AS OrderType, " &
             "(SELECT count(*) FROM ORDERLINES L WHERE L.OrderID = O.OrderID) AS LineCnt, " &
             "(SELECT ifnull(sum(L.Qty),0) FROM ORDERLINES L WHERE L.OrderID = O.OrderID) AS QtyCnt " &
             "FROM ORDERS O LEFT JOIN CUSTS C ON C.Num = O.CustNum WHERE O.Status < 2",
-        "CREATE VIEW IF NOT EXISTS HOGrid AS SELECT 0 AS Selected, O.Slsrep AS SR, O.CustNum, C.Customer, O.OrderID, " &
+        "CREATE VIEW IF NOT EXISTS HOGrid AS SELECT 0 AS Selected, O.Slsrep AS SR, O.CustNum, ifnull(C.Customer,'') AS Customer, O.OrderID, " &
             "O.CreateDt AS Created, O.Type, (SELECT count(*) FROM ORDERLINES L WHERE L.OrderID = O.OrderID) AS LineCnt, " &
             "(SELECT ifnull(sum(L.Qty),0) FROM ORDERLINES L WHERE L.OrderID = O.OrderID) AS QtyCnt " &
             "FROM ORDERS O LEFT JOIN CUSTS C ON C.Num = O.CustNum WHERE O.Status = 2",
-        "CREATE VIEW IF NOT EXISTS TOGrid AS SELECT 0 AS Selected, O.Slsrep AS SR, O.CustNum, C.Customer, O.OrderID, " &
+        "CREATE VIEW IF NOT EXISTS TOGrid AS SELECT 0 AS Selected, O.Slsrep AS SR, O.CustNum, ifnull(C.Customer,'') AS Customer, O.OrderID, " &
             "O.CreateDt AS Created, O.Type, (SELECT count(*) FROM ORDERLINES L WHERE L.OrderID = O.OrderID) AS LineCnt, " &
             "(SELECT ifnull(sum(L.Qty),0) FROM ORDERLINES L WHERE L.OrderID = O.OrderID) AS QtyCnt " &
             "FROM ORDERS O LEFT JOIN CUSTS C ON C.Num = O.CustNum WHERE O.Status = 3",
         "CREATE VIEW IF NOT EXISTS SOLinesGrid AS SELECT L.OrderID, L.LineNum, O.Whse, L.ItemNum AS Item, L.Unit, L.Qty, " &
             "CASE L.Unit WHEN 1 THEN I.UM1 WHEN 2 THEN I.UM2 WHEN 3 THEN I.UM3 WHEN 4 THEN I.UM4 END AS UM, " &
-            "I.Item AS ItemDesc, I.RtlPak, ifnull(P.U1Retail,0) AS U1Retail, " &
+            "ifnull(I.Item,'') AS ItemDesc, ifnull(I.RtlPak,'') AS RtlPak, ifnull(P.U1Retail,0) AS U1Retail, " &
             "ifnull(CASE L.Unit WHEN 1 THEN P.U1Price WHEN 2 THEN P.U2Price WHEN 3 THEN P.U3Price WHEN 4 THEN P.U4Price END,0) AS Price, " &
             "L.CR, L.Price AS Override FROM ORDERLINES L JOIN ORDERS O ON O.OrderID = L.OrderID " &
             "LEFT JOIN ITEMS I ON I.Whse = O.Whse AND I.ItemNum = L.ItemNum " &
