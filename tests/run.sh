@@ -9,8 +9,8 @@ dotnet build tests/ZALVERIA.Tests/ZALVERIA.Tests.vbproj -c Release -nologo -v q 
 
 work=$(mktemp -d)
 mkdir -p "$work/ftp" "$work/home"
-export ZALVERIA_FTP_ROOT="$work/ftp" ZALVERIA_FTP_PORT=2121
-python3 -m pyftpdlib -i 127.0.0.1 -p "$ZALVERIA_FTP_PORT" -w -d "$ZALVERIA_FTP_ROOT" -u zalveria -P zalveria >"$work/ftp.log" 2>&1 &
+export ZALVERIA_FTP_ROOT="$work/ftp" ZALVERIA_FTP_PORT=${ZALVERIA_FTP_PORT:-2121}
+/usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p "$ZALVERIA_FTP_PORT" -w -d "$ZALVERIA_FTP_ROOT" -u zalveria -P zalveria >"$work/ftp.log" 2>&1 &
 ftp_pid=$!
 trap 'kill $ftp_pid 2>/dev/null; rm -rf "$work"' EXIT
 sleep 1
