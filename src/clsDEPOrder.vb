@@ -34,6 +34,8 @@ Public Class clsDEPOrder
                 End With
             Next
 
+            'The saved order stays selected with its lines, ready to send
+            objSettings.objSelOrder.LoadLines()
             Return True
         Catch ex As Exception
             objSettings.strError = ex.Message

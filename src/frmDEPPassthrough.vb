@@ -550,7 +550,8 @@ Public Class frmDEPPassthrough
                                     lngUnit = Val(strBarcode.Substring(1, (strBarcode.Length - 1)))
                                     blnFoundUnit = True
                                 Else
-                                    lngUnit += Val(strBarcode.Substring(1, (strBarcode.Length - 1)))
+                                    'The line already holds the earlier quantities: add only this one (the update takes 1 off)
+                                    lngUnit = Val(strBarcode.Substring(1, (strBarcode.Length - 1))) + 1
                                 End If
 
                             Else
@@ -693,14 +694,15 @@ Public Class frmDEPPassthrough
     Private Function FindItemInSelItems(ByVal pstrBarcode As String, ByVal pstrUnit As String, ByRef pobjItem As clsDEPSelItem) As Boolean
         Try
             Dim objItem As New clsDEPSelItem
+            'A barcode that is not in the items file stays as scanned
+            If Not FindItemInItemsFile(pstrBarcode, pstrUnit, objItem) Then objItem.strItemNum = pstrBarcode
             For x As Integer = 1 To mobjSelItems.intCount
-                If mobjSelItems.Item(x).strItemNum = pstrBarcode Then
+                If mobjSelItems.Item(x).strItemNum = objItem.strItemNum Then
                     pobjItem = mobjSelItems.Item(x)
                     Return True
                 End If
             Next
             'Not in the list yet, so it becomes a new line
-            objItem.strItemNum = pstrBarcode
             mobjSelItems.Add(objItem)
             pobjItem = objItem
             Return True
@@ -710,8 +712,9 @@ Public Class frmDEPPassthrough
         End Try
     End Function
     ''' <summary>
-    ''' Only accepts an 8-character barcode whose seventh character is "0". The first six characters
-    ''' are taken as the item number. Any other shape sets mstrMessage and returns False.
+    ''' An 8-character barcode whose seventh character is "0" is looked up by its first six
+    ''' characters, any other barcode as it is, through clsSQLItem.FindViaDACLogic (ITEMS, or SCANS
+    ''' by UPC). A hit leaves the item's number and description in a new pobjItem.
     ''' </summary>
     Private Function FindItemInItemsFile(ByVal pstrBarcode As String, ByVal pstrUnit As String, ByRef pobjItem As clsDEPSelItem) As Boolean
         Try
@@ -725,12 +728,18 @@ Public Class frmDEPPassthrough
                 strItemNum = pstrBarcode.Substring(0, 6)
             Else
                 mstrMessage = "Not in DAC Number format so try and find it as is."
-                Return False
+                strItemNum = pstrBarcode
             End If
 
             pobjItem = New clsDEPSelItem
 
-            Return False
+            Dim objSQLItem As New clsSQLItem
+            objSQLItem.FindViaDACLogic(strItemNum)
+            If objSQLItem.intCount = 0 Then Return False
+            pobjItem.strItemNum = objSQLItem.strItemNum
+            pobjItem.strItemDesc = objSQLItem.strItem
+
+            Return True
         Catch ex As Exception
             mstrError = ex.Message
             Return False
@@ -784,7 +793,7 @@ Public Class frmDEPPassthrough
         End Try
     End Function
     ''' <summary>
-    ''' strRCVCode is only advanced after ExportOrders succeeds. Val reads it as a number, so "41"
+    ''' strRCVCode is only advanced after SendCurrentOrder succeeds. Val reads it as a number, so "41"
     ''' becomes "42" and an empty value becomes "1".
     ''' </summary>
     Private Function SendData() As Boolean
@@ -792,8 +801,8 @@ Public Class frmDEPPassthrough
             strMessage("")
 
             '1. Send the data to host system
-            If Not objSettings.objHostServer.ExportOrders Then
-                Throw New Exception(objSettings.strError)
+            If Not objSettings.objSelOrder.SendCurrentOrder Then
+                Throw New Exception(objSettings.objSelOrder.StrError)
             End If
 
             '2. Renumber for the next order
