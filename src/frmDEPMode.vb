@@ -527,7 +527,7 @@ Public Class frmDEPMode
             strMessage("")
             Cursor = Cursors.WaitCursor
             If SaveUI(False) = False Then Throw New Exception(mstrError)
-            If objSettings.objHostServer.TestDeviceCnn = False Then Throw New Exception(objSettings.strError)
+            If objSettings.objHostServer.TestDeviceCnn = False Then Throw New Exception(objSettings.objHostServer.strError)
 
             strMessageBox("Test file sent.")
             Cursor = Cursors.Arrow
@@ -713,19 +713,19 @@ Public Class frmDEPMode
             ' initialization then fails, the earlier stored settings are already gone.
             If ClearExisting() = False Then Throw New Exception("Couldn't clear existing settings, uncheck and try again")
 
-            ' The account must be activated before InitializeINI runs. Each step throws with
-            ' objSettings.strError appended, so the second step never runs after the first fails.
+            ' The account must be activated before InitializeINI runs. Each step throws with the host
+            ' server's strError appended, so the second step never runs after the first fails.
             If objSettings.objHostServer.ActivateAccount(False) = True Then
                 strMessage("Account activated.")
             Else
-                Throw New Exception("Problem activating account. " + objSettings.strError)
+                Throw New Exception("Problem activating account. " + objSettings.objHostServer.strError)
             End If
             If objSettings.objHostServer.InitializeINI(False) = True Then
                 strMessageBox("Account activated and settings initialized.")
                 ' Reloads the form so it shows what InitializeINI wrote.
                 LoadUI()
             Else
-                Throw New Exception("Problem initializing your account, contact the distributor for options. " + objSettings.strError)
+                Throw New Exception("Problem initializing your account, contact the distributor for options. " + objSettings.objHostServer.strError)
             End If
 
         Catch ex As Exception
