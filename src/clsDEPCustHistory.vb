@@ -517,7 +517,7 @@ Public Class clsDEPCustHistory
 
             ' *** what is left in filename after removing path & extension
             ' *** is the customer number in the extract
-            pstrCustNum = pstrPathFile
+            pstrCustNum = objSettings.strDOSRPath & "\" & IO.Path.GetFileName(pstrPathFile)
             pstrCustNum = pstrCustNum.Replace(objSettings.strDOSRPath, "")
             pstrCustNum = pstrCustNum.Replace("\C", "")
             pstrCustNum = pstrCustNum.Replace(".OSH", "")
@@ -746,7 +746,7 @@ Public Class clsDEPCustHistory
 
             ' *** what is left in filename after removing path & extension
             ' *** is the customer number in the extract
-            pstrCustNum = pstrPathFile
+            pstrCustNum = objSettings.strDOAltSRPath & "\" & IO.Path.GetFileName(pstrPathFile)
             ' The customer number comes from the file name with strDOAltSRPath removed, under the
             ' same rules as the main loader; 'X:\Alt\C777.OSH' gives '777'.
             pstrCustNum = pstrCustNum.Replace(objSettings.strDOAltSRPath, "")

@@ -180,7 +180,7 @@ Partial Public Class clsSQLDatabase
             Dim strItem As String = ""
 
             'Pull the Hot List number from the file name
-            strHL = pstrPathFile.Replace(objSettings.strDACOfficePath, "")
+            strHL = (objSettings.strDACOfficePath & "\" & Path.GetFileName(pstrPathFile)).Replace(objSettings.strDACOfficePath, "")
             strHL = strHL.Replace("\HL", "")
             strHL = strHL.Replace(".CSV", "")
 
