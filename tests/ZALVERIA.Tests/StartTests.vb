@@ -25,6 +25,7 @@ Public Class StartTests
     <Test>
     Public Sub MainWindowShowsEmptyGridOnEmptyDatabase()
         TestEnv.Sql("delete from ORDERS")
+        TestEnv.Sql("delete from FILES")
         Using frm As New frmDEPmain
             frm.Show()
             Application.DoEvents()
