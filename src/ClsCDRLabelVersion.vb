@@ -133,7 +133,7 @@ Public Class ClsCDRLabelVersion
 		'Shows Label For ALL RETAIL DATA Showing information from the Version object.  This function creates a picture file of
 		'the proposed label which can be shown in the retail information form
 		'
-		Dim strGIFpath As String = objSettings.strRetailLabelsPath & "\RSLVersion.gif"
+		Dim strGIFpath As String = IO.Path.Combine(objSettings.strRetailLabelsPath, "RSLVersion.gif")
 
 
 		' Without a retail row no image is made, and "" is returned instead of a path.

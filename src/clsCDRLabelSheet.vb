@@ -284,7 +284,7 @@ Public Class ClsCDRLabelSheet
     Public Function ShowPage() As String
         Dim strPathFile As String
         ' The path is built before the Try so the outer Catch can still return it.
-        strPathFile = objSettings.strRetailLabelsPath & "\" & "Page.gif"
+        strPathFile = Path.Combine(objSettings.strRetailLabelsPath, "Page.gif")
         Try
             Dim X As Integer = 0
             Dim Y As Integer = 0

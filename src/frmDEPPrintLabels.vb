@@ -396,7 +396,7 @@ Public Class FrmDEPPrintLabels
             'Either from the online folder or from the server.
             'This will not use the spreadsheet
             If mcls.ExportToPDF = False Then
-                mstrMessage += "Could not export " & sender.focuseditem.text & ".  " & mcls.StrError
+                mstrMessage += "Could not export.  " & mcls.StrError
                 Throw New Exception(mstrMessage)
             End If
 
