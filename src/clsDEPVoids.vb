@@ -214,13 +214,14 @@ Public Class clsDEPVoids
                 ' another warehouse, are left out.
                 strSQL += "join items I on (I.ItemNum = V.SKU) "
                 strSQL += "left Join orderlines L on (L.OrderID = " & objSettings.objSelOrder.IntOrderID.ToString & "  and L.ItemNum =I.ItemNum) "
-                ' @CustNum is used both for the customer's price row and for the store whose voids
-                ' are listed.
+                ' The store is matched by number, as clsSQLCustomer.LoadVoidsReport does, so store
+                ' 123 lists for customer 000123.
                 strSQL += "left join price P on (P.CustNum = @CustNum and P.ItemNum = I.ItemNum) "
-                strSQL += "Where V.StoreID = @CustNum and I.Whse = @Whse "
+                strSQL += "Where V.StoreID = @StoreID and I.Whse = @Whse "
 
                 objcmd.CommandText = strSQL
                 objcmd.Parameters.AddWithValue("@CustNum", objSettings.objSelOrder.StrCustNum)
+                objcmd.Parameters.AddWithValue("@StoreID", CLng(objSettings.objSelOrder.StrCustNum))
                 objcmd.Parameters.AddWithValue("@Whse", objSettings.objSelOrder.StrWhse)
 
                 sqlDR = objcmd.ExecuteReader()
