@@ -104,9 +104,9 @@ Partial Public Class clsSQLDatabase
             "(SELECT ifnull(sum(L.Qty),0) FROM ORDERLINES L WHERE L.OrderID = O.OrderID) AS QtyCnt " &
             "FROM ORDERS O LEFT JOIN CUSTS C ON C.Num = O.CustNum WHERE O.Status = 3",
         "CREATE VIEW IF NOT EXISTS SOLinesGrid AS SELECT L.OrderID, L.LineNum, O.Whse, L.ItemNum AS Item, L.Unit, L.Qty, " &
-            "CASE L.Unit WHEN 1 THEN I.UM1 WHEN 2 THEN I.UM2 WHEN 3 THEN I.UM3 WHEN 4 THEN I.UM4 END AS UM, " &
+            "CASE ifnull(nullif(L.Unit, 0), CAST(I.StdSell AS INTEGER)) WHEN 1 THEN I.UM1 WHEN 2 THEN I.UM2 WHEN 3 THEN I.UM3 WHEN 4 THEN I.UM4 END AS UM, " &
             "ifnull(I.Item,'') AS ItemDesc, ifnull(I.RtlPak,'') AS RtlPak, ifnull(P.U1Retail,0) AS U1Retail, " &
-            "ifnull(CASE L.Unit WHEN 1 THEN P.U1Price WHEN 2 THEN P.U2Price WHEN 3 THEN P.U3Price WHEN 4 THEN P.U4Price END,0) AS Price, " &
+            "ifnull(CASE ifnull(nullif(L.Unit, 0), CAST(I.StdSell AS INTEGER)) WHEN 1 THEN P.U1Price WHEN 2 THEN P.U2Price WHEN 3 THEN P.U3Price WHEN 4 THEN P.U4Price END,0) AS Price, " &
             "L.CR, L.Price AS Override FROM ORDERLINES L JOIN ORDERS O ON O.OrderID = L.OrderID " &
             "LEFT JOIN ITEMS I ON I.Whse = O.Whse AND I.ItemNum = L.ItemNum " &
             "LEFT JOIN PRICE P ON P.CustNum = O.CustNum AND P.ItemNum = L.ItemNum"}

@@ -838,9 +838,10 @@ Module modDEPGlobals
     End Function
 
     Public Function CheckBatteryPercent() As Object
-        Dim powerStat As System.Windows.Forms.PowerStatus = SystemInformation.PowerStatus
+        Dim powerStat As System.Windows.Forms.PowerStatus
         Dim tsngBatteryLifePercent As Single = 0
         Try
+            powerStat = SystemInformation.PowerStatus
             ' The message is rebuilt from empty on every call.
             strBatteryMessage = ""
             tsngBatteryLifePercent = powerStat.BatteryLifePercent
