@@ -4,8 +4,13 @@
 ''' back to the order screen's item box.
 ''' </summary>
 Public Class frmDEPDeviceHistory
+    Inherits frmDEPItemLookup
 
-    Public frmParent As frmDEPOrderEdit
+    Public Sub New()
+        MyBase.New()
+        Text = "Device History"
+        mstrItemColumn = "ItemNum"
+    End Sub
 
     Private Sub frmDEPDeviceHistory_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim objHistory As New clsDEPDeviceHistory
@@ -16,31 +21,6 @@ Public Class frmDEPDeviceHistory
             For i As Integer = 5 To Math.Min(31, dgItems.Columns.Count - 1)
                 dgItems.Columns(i).Visible = False
             Next
-        Catch ex As Exception
-            lblMessage.Text = ex.Message
-        End Try
-    End Sub
-
-    Private Sub dgItems_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgItems.CellDoubleClick
-        If e.RowIndex >= 0 Then SelectItem()
-    End Sub
-
-    Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
-        SelectItem()
-    End Sub
-
-    ''' <summary>
-    ''' Hands the current row's item to the order screen and closes; a refused item keeps the
-    ''' screen open with a message.
-    ''' </summary>
-    Private Sub SelectItem()
-        Try
-            If frmParent.UpdateItemBox(CStr(dgItems.CurrentRow.Cells("ItemNum").Value).Trim) Then
-                Me.Close()
-            Else
-                frmParent.PlayBeep()
-                lblMessage.Text = "Item not on file."
-            End If
         Catch ex As Exception
             lblMessage.Text = ex.Message
         End Try

@@ -6,8 +6,14 @@ Imports System.Data.SQLite
 ''' screen's item box.
 ''' </summary>
 Public Class frmDEPHotList
+    Inherits frmDEPItemLookup
 
-    Public frmParent As frmDEPOrderEdit
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        Text = "Hot List"
+        mstrItemColumn = "ItemNo"
+    End Sub
 
     Private Sub frmDEPHotList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim dtLists As New DataTable
@@ -42,31 +48,6 @@ Public Class frmDEPHotList
             End Using
 
             dgItems.DataSource = dtItems
-        Catch ex As Exception
-            lblMessage.Text = ex.Message
-        End Try
-    End Sub
-
-    Private Sub dgItems_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgItems.CellDoubleClick
-        If e.RowIndex >= 0 Then SelectItem()
-    End Sub
-
-    Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
-        SelectItem()
-    End Sub
-
-    ''' <summary>
-    ''' Hands the current row's item to the order screen and closes; a refused item keeps the
-    ''' screen open with a message.
-    ''' </summary>
-    Private Sub SelectItem()
-        Try
-            If frmParent.UpdateItemBox(CStr(dgItems.CurrentRow.Cells("ItemNo").Value).Trim) Then
-                Me.Close()
-            Else
-                frmParent.PlayBeep()
-                lblMessage.Text = "Item not on file."
-            End If
         Catch ex As Exception
             lblMessage.Text = ex.Message
         End Try

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class frmDEPCustHistory
+Partial Class frmDEPItemLookup
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -69,9 +69,8 @@ Partial Class frmDEPCustHistory
         Me.Controls.Add(Me.lblMessage)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "frmDEPCustHistory"
+        Me.Name = "frmDEPItemLookup"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "Customer History"
         CType(Me.dgItems, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
