@@ -614,7 +614,7 @@ Public Class clsSQLOrders
 
 		Return blnReturn
 	End Function
-	Private Function CreateHOGrid() As Boolean
+	Public Function LoadHistoryOrders() As Boolean
 		Dim blnReturn As Boolean = False
 
 		Dim strSQL As String = ""
@@ -673,7 +673,7 @@ Public Class clsSQLOrders
 				strSQL = "insert into orders (Whse, Slsrep,CustNum,Message,CreateDt,Route,PONum,status,type,'total') "
 				' The copy starts on hold (status 0) with type 0, so it must be made ready before
 				' it can be sent.
-				strSQL += " select Whse,Slsrep,CustNum,Message,CreateDt,Route,PONum,0,0,'total' from orders where orderid = " + pintOrderID.ToString
+				strSQL += " select Whse,Slsrep,CustNum,Message,CreateDt,Route,PONum,0,0,total from orders where orderid = " + pintOrderID.ToString
 				cmdSql.CommandText = strSQL
 				If cmdSql.ExecuteNonQuery = 1 Then
 					' A null cr is copied as an empty string.
@@ -773,7 +773,7 @@ Public Class clsSQLOrders
 				strSQL = "insert into orders (Whse, Slsrep,CustNum,Message,CreateDt,Route,PONum,status,type,'total') "
 				' A template copy gets status 3 and keeps the source type. Its lines are linked
 				' the same way as in CopyOrder.
-				strSQL += " select Whse,Slsrep,CustNum,Message,CreateDt,Route,PONum,3,type,'total' from orders where orderid = " + pintOrderID.ToString
+				strSQL += " select Whse,Slsrep,CustNum,Message,CreateDt,Route,PONum,3,type,total from orders where orderid = " + pintOrderID.ToString
 				cmdSql.CommandText = strSQL
 				If cmdSql.ExecuteNonQuery = 1 Then
 					strSQL = "insert into orderlines (orderid, linenum, itemnum, filler, qty, sign, unit, zeros, price, blank, price2, cr ) "

@@ -284,7 +284,7 @@ Public Class frmDEPOrderView
                 ' Val reads the leading number and gives 0 for text that isn't numeric, so
                 ' quantities of 2, 3 and "x" total 5. The Double sum is rounded by CInt, and a
                 ' total beyond Integer range throws, so LoadTotalTab returns False.
-                If dgLines.Rows(x).Cells("Qty").Value <> strNull Then
+                If dgLines.Rows(x).Cells("Qty").Value.ToString <> strNull Then
                     intPieceCount = CInt(intPieceCount + Val(dgLines.Rows(x).Cells("Qty").Value))
                 End If
             Next

@@ -4,6 +4,7 @@ Imports CDRTablet
 
 Public Class frmDEPTemplates
     Private mblnCopy As Boolean = False
+    Private mblnHistory As Boolean = False
     Private mstrError As String = ""
     Private WithEvents mobjSQLOrders As clsSQLOrders
 
@@ -19,10 +20,12 @@ Public Class frmDEPTemplates
     ''' </summary>
     Private Enum enumGridColumns2
         inteColSelect = 0
+        inteColSelected
         inteColSR
         inteColCustNo
         inteColCustomer
         inteColOrderNo
+        inteColCreated
         inteColType
         inteColLines
         inteColQty
@@ -53,7 +56,7 @@ Public Class frmDEPTemplates
         End Try
 
         Try
-            lblInst.Text = "Click on template to View, Delete or Copy."
+            lblInst.Text = If(mblnHistory, "Click on order to View.", "Click on template to View, Delete or Copy.")
 
             strMessage("")
             LoadGrid()
@@ -71,7 +74,7 @@ Public Class frmDEPTemplates
     ''' </summary>
     Private Function LoadGrid() As Boolean
         Try
-            If Not mobjSQLOrders.LoadTemplateOrders Then
+            If Not If(mblnHistory, mobjSQLOrders.LoadHistoryOrders, mobjSQLOrders.LoadTemplateOrders) Then
                 strMessage("Couldn't load orders", 1)
             End If
 
@@ -86,6 +89,19 @@ Public Class frmDEPTemplates
 
 
     End Function
+
+    ''' <summary>
+    ''' Lists the sent orders instead of the templates, to view only: copy, delete and select all
+    ''' are hidden.
+    ''' </summary>
+    Public Sub ShowHistory()
+        mblnHistory = True
+        Text = gstrAppName & " - History"
+        btnCopy.Visible = False
+        btnDelete.Visible = False
+        btnSelectAll.Visible = False
+        ShowDialog()
+    End Sub
 
     ''' <summary>
     ''' Entering the grid selects a default row at once. On an empty grid the user gets a message

@@ -271,7 +271,7 @@ Partial Public Class frmDEPmain
     End Sub
 
     ''' <summary>
-    ''' Opens the selected order in the order screen that btnNew_Click would choose.
+    ''' Loads the selected order and opens it in the order screen that btnNew_Click would choose.
     ''' </summary>
     Private Sub EditOrder()
         Dim frm As Object = Nothing
@@ -284,6 +284,7 @@ Partial Public Class frmDEPmain
                 objSettings.objSelOrder = Nothing
             End If
             objSettings.objSelOrder = New ClsSQLOrder
+            If Not objSettings.objSelOrder.LoadOrder(CInt(mstrSelOrderNo)) Then Throw New Exception(objSettings.objSelOrder.StrError)
             If objSettings.blnOrdEntryV2 Then
                 frm = New FrmZALVERIAOrderEdit
             Else
@@ -342,6 +343,26 @@ Partial Public Class frmDEPmain
         Dim frm As New frmDEPPassthrough
         frm.ShowDialog()
         RefreshUI()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the sent orders in the templates screen, to view only; says so when there are none.
+    ''' </summary>
+    Private Sub ViewHistoryToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ViewHistoryToolStripMenuItem.Click
+        Try
+            strMessage("")
+            Dim objHistory As New clsSQLOrders
+            If Not objHistory.LoadHistoryOrders Then Throw New Exception(objHistory.strError)
+            If objHistory.intCount = 0 Then
+                strMessage("There are no sent orders.")
+            Else
+                Dim frm As New frmDEPTemplates
+                frm.ShowHistory()
+            End If
+        Catch ex As Exception
+            mstrError = ex.Message
+            strMessage(mstrError, 1)
+        End Try
     End Sub
 
     Private Sub ViewTemplatesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ViewTemplatesToolStripMenuItem.Click
