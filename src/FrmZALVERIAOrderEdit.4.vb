@@ -340,18 +340,19 @@ Partial Public Class FrmZALVERIAOrderEdit
                     ' of the layout into the outer catch. Price, Override, Retail and CR have
                     ' their own Try blocks, so those four may be absent without stopping the
                     ' layout.
-                    DgLines.Columns.Item("OrderID").Width = 0
+                    ' 5 is the columns' MinimumWidth: .NET raises a smaller width to it, Mono throws.
+                    DgLines.Columns.Item("OrderID").Width = 5
                     DgLines.Columns.Item("OrderID").Visible = False
-                    DgLines.Columns.Item("LineNum").Width = 0
+                    DgLines.Columns.Item("LineNum").Width = 5
                     DgLines.Columns.Item("LineNum").Visible = False
                     If objSettings.blnMultipleWarehouse = True Then
-                        DgLines.Columns.Item("Whse").Width = 0
+                        DgLines.Columns.Item("Whse").Width = 5
                         DgLines.Columns.Item("Whse").Visible = False
                     Else
                         DgLines.Columns.Item("Whse").Visible = False
                     End If
                     DgLines.Columns.Item("Item").Width = 60
-                    DgLines.Columns.Item("Unit").Width = 0
+                    DgLines.Columns.Item("Unit").Width = 5
                     DgLines.Columns.Item("Unit").Visible = False
                     DgLines.Columns.Item("Qty").Width = 40
                     DgLines.Columns.Item("UM").Width = 40

@@ -267,10 +267,6 @@ Partial Public Class FrmZALVERIAOrderEdit
                     objSettings.objSelOrder.IntType = 4
             End Select
 
-            ' Every save clears the message and PO number.
-            objSettings.objSelOrder.StrMessage = ""
-            objSettings.objSelOrder.StrPONum = ""
-
             If Me.ChkExportOrder.Checked = True Then
                 objSettings.objSelOrder.IntStatus = 1
             Else

@@ -204,9 +204,8 @@ Partial Public Class FrmZALVERIAOrderEdit
 
         Try
             lngError = -1
-            ' The text and CSV loads always read from this fixed folder, not from a setting.
-            strPath = "C:\CALRODOR"
-            strFileName = "DEItems.txt"
+            strPath = Path.GetDirectoryName(objSettings.strPathFileLoadText)
+            strFileName = Path.GetFileName(objSettings.strPathFileLoadText)
             StrMessage("", 0)
             mclsBarCodes = getBarcodesViaText(strPath, strFileName, lngError)
             Select Case lngError
@@ -249,8 +248,8 @@ Partial Public Class FrmZALVERIAOrderEdit
 
         Try
             lngError = -1
-            strPath = "C:\CALRODOR"
-            strFileName = "DEItems.csv"
+            strPath = Path.GetDirectoryName(objSettings.strPathFileLoadCSV)
+            strFileName = Path.GetFileName(objSettings.strPathFileLoadCSV)
             StrMessage("", 0)
             mclsBarCodes = getBarcodesViaCSV(strPath, strFileName, lngError)
             Select Case lngError
