@@ -79,9 +79,10 @@ Partial Public Class frmDEPmain
     Private Sub RefreshFileUI(pstrFilename As String, plblDate As Label, plblCnt As Label)
         Dim blnCurrent As Boolean = False
         Try
-            plblDate.Text = objSettings.objDatabase.Item(pstrFilename).strModified
-            plblCnt.Text = objSettings.objDatabase.Item(pstrFilename).intLines
-            blnCurrent = objSettings.objDatabase.Item(pstrFilename).blnIsCurrent
+            Dim objFile As clsCDRFile = objSettings.objDatabase.Item(pstrFilename)
+            plblDate.Text = objFile.strModified
+            plblCnt.Text = objFile.intLines
+            blnCurrent = objFile.blnIsCurrent
         Catch ex As Exception
             plblDate.Text = "Never"
             plblCnt.Text = ""
