@@ -1152,7 +1152,7 @@ Public Class clsCDRHostServer
     Private mstrDOLog As String = ""
     Public ReadOnly Property strDOLog() As String
         Get
-            Return mstrDOLog
+            Return mobjFTP.strDOLog
         End Get
     End Property
     Public Function ImportDOOGFile() As Boolean

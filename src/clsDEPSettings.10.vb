@@ -552,17 +552,17 @@ Partial Public Class clsDEPSettings
     End Function
 
     ''' <summary>
-    ''' The folder is everything before the last backslash. For example, "C:\Orders\a.pdf" gives i =
-    ''' 9 and the folder "C:\Orders".
+    ''' The folder is everything before the last directory separator. For example, "C:\Orders\a.pdf"
+    ''' on Windows gives i = 9 and the folder "C:\Orders".
     ''' </summary>
     Public Function PerformPathFileValidation(ByVal pstrPathFilename As String, ByRef pstrError As String) As Boolean
         'Purpose:   To make sure that the Path of the Filename 
         '           to be used does exist and name the file being accessed does exist to be manipulated.
         Dim strError As String = ""       'to store the error messsage 
         Try
-            ' With no backslash, LastIndexOf gives -1 and Substring throws. The outer Catch then
+            ' With no separator, LastIndexOf gives -1 and Substring throws. The outer Catch then
             ' returns False with the message.
-            Dim i As Integer = pstrPathFilename.LastIndexOf("\")
+            Dim i As Integer = pstrPathFilename.LastIndexOf(IO.Path.DirectorySeparatorChar)
             Dim strPath As String = pstrPathFilename.Substring(0, i)
 
             'Check if Path exists

@@ -66,22 +66,22 @@ Partial Public Class clsDEPSettings
     ''' </summary>
     Public ReadOnly Property strItemPathFile As String
         Get
-            Return strLocalImportPath & "\" & strImportItemFile & strImportItemFileExt
+            Return IO.Path.Combine(strLocalImportPath, strImportItemFile & strImportItemFileExt)
         End Get
     End Property
     Public ReadOnly Property strClassPathFile As String
         Get
-            Return strLocalImportPath & "\" & strImportClassFile & strImportClassFileExt
+            Return IO.Path.Combine(strLocalImportPath, strImportClassFile & strImportClassFileExt)
         End Get
     End Property
     Public ReadOnly Property strCustomerPathFile As String
         Get
-            Return strLocalImportPath & "\" & strImportCustFile & strImportCustFileExt
+            Return IO.Path.Combine(strLocalImportPath, strImportCustFile & strImportCustFileExt)
         End Get
     End Property
     Public ReadOnly Property strScanPathFile As String
         Get
-            Return strLocalImportPath & "\" & strImportScanFile & strImportScanFileExt
+            Return IO.Path.Combine(strLocalImportPath, strImportScanFile & strImportScanFileExt)
         End Get
     End Property
     ''' <summary>
@@ -90,12 +90,12 @@ Partial Public Class clsDEPSettings
     ''' </summary>
     Public ReadOnly Property strPricePathFile As String
         Get
-            Return strLocalImportPath & "\" & strPriceFilename
+            Return IO.Path.Combine(strLocalImportPath, strPriceFilename)
         End Get
     End Property
     Public ReadOnly Property strAltPricePathFile As String
         Get
-            Return strLocalImportPath & "\" & strAltPriceFilename
+            Return IO.Path.Combine(strLocalImportPath, strAltPriceFilename)
         End Get
     End Property
 
@@ -105,7 +105,7 @@ Partial Public Class clsDEPSettings
     ''' </summary>
     Public ReadOnly Property strTestPathFile As String
         Get
-            Return strLocalExportPath & "\" & mstrTestFile
+            Return IO.Path.Combine(strLocalExportPath, mstrTestFile)
         End Get
     End Property
 
@@ -133,7 +133,7 @@ Partial Public Class clsDEPSettings
     ''' </summary>
     Public ReadOnly Property strDOOGPathFile As String
         Get
-            Return strDACOfficePath & "\" & strDOOGFilename
+            Return IO.Path.Combine(strDACOfficePath, strDOOGFilename)
         End Get
     End Property
     Public ReadOnly Property strDOHotListFilename As String
@@ -143,7 +143,7 @@ Partial Public Class clsDEPSettings
     End Property
     Public ReadOnly Property strDOHotListPathFile As String
         Get
-            Return strDACOfficePath & "\" & strDOHotListFilename
+            Return IO.Path.Combine(strDACOfficePath, strDOHotListFilename)
         End Get
     End Property
     Public ReadOnly Property strDOVoidsFilename As String
@@ -153,7 +153,7 @@ Partial Public Class clsDEPSettings
     End Property
     Public ReadOnly Property strDOVoidsPathFile As String
         Get
-            Return strDACOfficePath & "\" & strDOVoidsFilename
+            Return IO.Path.Combine(strDACOfficePath, strDOVoidsFilename)
         End Get
     End Property
     Public Property strRetailLabelsPath As String
@@ -173,9 +173,9 @@ Partial Public Class clsDEPSettings
         Get
             Select Case intModeIndex
                 Case 0
-                    Return strDACOfficePath & "\S" & strSlsmnNo.Trim
+                    Return IO.Path.Combine(strDACOfficePath, "S" & strSlsmnNo.Trim)
                 Case Else
-                    Return strDACOfficePath & "\C" & strCustNo.Trim
+                    Return IO.Path.Combine(strDACOfficePath, "C" & strCustNo.Trim)
             End Select
         End Get
     End Property
@@ -198,7 +198,7 @@ Partial Public Class clsDEPSettings
     End Property
     Public ReadOnly Property strDOSRPathFilename As String
         Get
-            Return strDOSRPath & "\" & strDOSRFilename
+            Return IO.Path.Combine(strDOSRPath, strDOSRFilename)
         End Get
     End Property
     ''' <summary>
@@ -274,7 +274,7 @@ Partial Public Class clsDEPSettings
     ''' </summary>
     Public ReadOnly Property strRCVDataPathFile As String
         Get
-            Return mstrLocalExportPath & "\" & strRCVDataFilename
+            Return IO.Path.Combine(mstrLocalExportPath, strRCVDataFilename)
         End Get
     End Property
     ''' <summary>
@@ -327,13 +327,13 @@ Partial Public Class clsDEPSettings
     End Property
     ''' <summary>
     ''' Only mode 0 has an alternate rep folder. In every other mode this returns "", and
-    ''' strDOAltSRFilename returns ".DOR", so strDOAltSRPathFilename comes out as "\.DOR".
+    ''' strDOAltSRFilename returns ".DOR", so strDOAltSRPathFilename comes out as ".DOR".
     ''' </summary>
     Public ReadOnly Property strDOAltSRPath As String
         Get
             Select Case intModeIndex
                 Case 0
-                    Return strDACOfficePath & "\S" & strAltSRNos.Trim
+                    Return IO.Path.Combine(strDACOfficePath, "S" & strAltSRNos.Trim)
                 Case Else
                     Return ""
             End Select
@@ -358,7 +358,7 @@ Partial Public Class clsDEPSettings
     End Property
     Public ReadOnly Property strDOAltSRPathFilename As String
         Get
-            Return strDOAltSRPath & "\" & strDOAltSRFilename
+            Return IO.Path.Combine(strDOAltSRPath, strDOAltSRFilename)
         End Get
     End Property
     ''' <summary>
@@ -383,7 +383,7 @@ Partial Public Class clsDEPSettings
     ''' </summary>
     Public ReadOnly Property strRCVINIPathFile As String
         Get
-            Return objSettings.strDACPath & "\" & strRCVINIFilename
+            Return IO.Path.Combine(objSettings.strDACPath, strRCVINIFilename)
         End Get
     End Property
     ''' <summary>
@@ -404,7 +404,7 @@ Partial Public Class clsDEPSettings
     End Property
     Public ReadOnly Property strRCVDefaultINIPathFile As String
         Get
-            Return objSettings.strDACPath & "\" & strRCVDefaultINIFilename
+            Return IO.Path.Combine(objSettings.strDACPath, strRCVDefaultINIFilename)
         End Get
     End Property
 

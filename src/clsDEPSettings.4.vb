@@ -449,7 +449,7 @@ Partial Public Class clsDEPSettings
                 ' There is one entry per comma-separated field. For example, "A,B,C" gives 3
                 ' entries, and "A,B," also gives 3, the last one empty.
                 For i = 0 To (objSettings.strReasons.Split(",").Length - 1)
-                    pcbo.Items.Add(Me.strReasons(i))
+                    pcbo.Items.Add(Me.strReason(i))
                 Next
                 ' This throws only if the list is empty, which a non-blank string cannot produce.
                 pcbo.SelectedIndex = 0

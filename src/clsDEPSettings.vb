@@ -399,7 +399,7 @@ Partial Public Class clsDEPSettings
     End Function
 
     ' Setup Folder Properties
-    Private mstrDACPath As String = "C:\DAC"
+    Private mstrDACPath As String = "C:\DAC".Replace("\"c, IO.Path.DirectorySeparatorChar)
     ''' <summary>
     ''' Setting this later changes only the root. Paths derived from it in the initializers below
     ''' keep the old root, e.g. mstrLabelSheetPath stays "C:\DAC\LabelSheets".
@@ -432,7 +432,7 @@ Partial Public Class clsDEPSettings
     ''' that value.
     ''' </summary>
     Private mstrINIPath As String = strDACPath
-    Private mstrLabelSheetPath As String = mstrDACPath & "\LabelSheets"
+    Private mstrLabelSheetPath As String = IO.Path.Combine(mstrDACPath, "LabelSheets")
     Public Property strLabelSheetPath() As String
         Get
             strLabelSheetPath = mstrLabelSheetPath
@@ -442,7 +442,7 @@ Partial Public Class clsDEPSettings
         End Set
     End Property
 
-    Private mstrLabelVersionsPath As String = mstrDACPath & "\LabelVersions"
+    Private mstrLabelVersionsPath As String = IO.Path.Combine(mstrDACPath, "LabelVersions")
     Public Property strLabelVersionsPath() As String
         Get
             strLabelVersionsPath = mstrLabelVersionsPath
@@ -452,24 +452,24 @@ Partial Public Class clsDEPSettings
         End Set
     End Property
 
-    Private mstrLabelAutoBatchesPath As String = mstrDACPath & "\LabelAutoBatches"
-    Private mstrLabelAutoBatchesSavePath As String = mstrDACPath & "\LabelSaveBatches"
-    Private mstrLibraryPath As String = mstrDACPath & "\Library"
-    Private mstrSettingsPath As String = mstrDACPath & "\Settings"
-    Private mstrTempPath As String = mstrDACPath & "\Temp"
+    Private mstrLabelAutoBatchesPath As String = IO.Path.Combine(mstrDACPath, "LabelAutoBatches")
+    Private mstrLabelAutoBatchesSavePath As String = IO.Path.Combine(mstrDACPath, "LabelSaveBatches")
+    Private mstrLibraryPath As String = IO.Path.Combine(mstrDACPath, "Library")
+    Private mstrSettingsPath As String = IO.Path.Combine(mstrDACPath, "Settings")
+    Private mstrTempPath As String = IO.Path.Combine(mstrDACPath, "Temp")
 
-    Private mstrOrderSheetPath As String = mstrDACPath & "\OrderSheets"
+    Private mstrOrderSheetPath As String = IO.Path.Combine(mstrDACPath, "OrderSheets")
 
-    Private mstrAudioPath As String = mstrDACPath & "\Audio"
-    Private mstrLocalImportPath As String = mstrDACPath & "\FilesToImport"
-    Private mstrLocalExportPath As String = mstrDACPath & "\OrdersToExport"
-    Private mstrLocalSavePath As String = mstrDACPath & "\SavedOrders"
+    Private mstrAudioPath As String = IO.Path.Combine(mstrDACPath, "Audio")
+    Private mstrLocalImportPath As String = IO.Path.Combine(mstrDACPath, "FilesToImport")
+    Private mstrLocalExportPath As String = IO.Path.Combine(mstrDACPath, "OrdersToExport")
+    Private mstrLocalSavePath As String = IO.Path.Combine(mstrDACPath, "SavedOrders")
     ''' <summary>
     ''' This is the same folder as mstrTempPath, "C:\DAC\Temp".
     ''' </summary>
-    Private mstrLocalTempPath As String = mstrDACPath & "\Temp"
+    Private mstrLocalTempPath As String = IO.Path.Combine(mstrDACPath, "Temp")
 
-    Private mstrRetailLabelsPath As String = mstrDACPath & "\RetailLabels"
+    Private mstrRetailLabelsPath As String = IO.Path.Combine(mstrDACPath, "RetailLabels")
 
     Private mstrImportItemFile As String = "ITEMS"
     Private mstrImportItemFileExt As String = ".DAT"
@@ -491,20 +491,20 @@ Partial Public Class clsDEPSettings
     ''' mstrLocalExportPath must be declared above this line to be filled in when this is built. The
     ''' result is "C:\DAC\OrdersToExport\Test.DAT".
     ''' </summary>
-    Private mstrTestPathFile As String = mstrLocalExportPath & "\" & mstrTestFile
+    Private mstrTestPathFile As String = IO.Path.Combine(mstrLocalExportPath, mstrTestFile)
 
-    Private mstrDACOfficePath As String = mstrDACPath & "\DACOffice"
+    Private mstrDACOfficePath As String = IO.Path.Combine(mstrDACPath, "DACOffice")
     Private mstrDeviceFile As String = "Device.DAT"
     ''' <summary>
     ''' Built the same way, giving "C:\DAC\OrdersToExport\Device.DAT".
     ''' </summary>
-    Private mstrDevicePathFile As String = mstrLocalExportPath & "\" & mstrDeviceFile
+    Private mstrDevicePathFile As String = IO.Path.Combine(mstrLocalExportPath, mstrDeviceFile)
     Private mstrDBFilename As String = "DEData.db"
     ''' <summary>
     ''' Gives "C:\DAC\FilesToImport\DEData.db". It depends on mstrLocalImportPath being initialized
     ''' first.
     ''' </summary>
-    Private mstrDBPathFile As String = mstrLocalImportPath & "\" & mstrDBFilename
+    Private mstrDBPathFile As String = IO.Path.Combine(mstrLocalImportPath, mstrDBFilename)
 
     'Setup Flag Properties
     Private mblnNewVersion As Boolean = False
@@ -735,10 +735,10 @@ Partial Public Class clsDEPSettings
     ''' These fields have no As clause, so they are typed Object. The "True" below is a string, not
     ''' a Boolean.
     ''' </summary>
-    Private mstrPathFileLoadText = "C:\DAC\DEItems.txt"
-    Private mstrPathFileLoadCSV = "C:\DAC\DEItems.csv"
+    Private mstrPathFileLoadText = IO.Path.Combine(mstrDACPath, "DEItems.txt")
+    Private mstrPathFileLoadCSV = IO.Path.Combine(mstrDACPath, "DEItems.csv")
 
-    Private mstrPathFileLoadOPL9728CSV = "C:\DAC\DATA.TXT"
+    Private mstrPathFileLoadOPL9728CSV = IO.Path.Combine(mstrDACPath, "DATA.TXT")
 
     Private mstrPathFileLoadCS3070 = "I:\Scanned Barcodes\Barcodes.txt"
     Private mstrMultItemAdd = "True"
@@ -776,9 +776,9 @@ Partial Public Class clsDEPSettings
     ''' Like the other paths, these are fixed at construction from the root "C:\DAC". For example,
     ''' the order PDF is "C:\DAC\DACExpressOrder.pdf".
     ''' </summary>
-    Private mstrPDFOrder As String = mstrDACPath & "\DACExpressOrder.pdf"
-    Private mstrPDFFilename As String = mstrDACPath & "\DACExpressQtyScans.pdf"
-    Private mstrPDFLabel As String = mstrDACPath & "\Item.pdf"
+    Private mstrPDFOrder As String = IO.Path.Combine(mstrDACPath, "DACExpressOrder.pdf")
+    Private mstrPDFFilename As String = IO.Path.Combine(mstrDACPath, "DACExpressQtyScans.pdf")
+    Private mstrPDFLabel As String = IO.Path.Combine(mstrDACPath, "Item.pdf")
 
     ''' <summary>
     ''' Unlike the lazy properties above, both PDF helpers are created for every settings object as

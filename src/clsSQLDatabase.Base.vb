@@ -39,7 +39,7 @@ Partial Public Class clsSQLDatabase
     ''' recreates are written here as that loader creates them.
     ''' </summary>
     Private Shared ReadOnly mastrSchema() As String = {
-        "CREATE TABLE IF NOT EXISTS ORDERS (OrderID INTEGER PRIMARY KEY, EntryDt TEXT DEFAULT (date('now','localtime')), " &
+        "CREATE TABLE IF NOT EXISTS ORDERS (OrderID INTEGER PRIMARY KEY, EntryDt DATE DEFAULT (date('now','localtime')), " &
             "EntryTm TEXT DEFAULT (time('now','localtime')), Whse TEXT DEFAULT '', Slsrep TEXT DEFAULT '', Zeros TEXT DEFAULT '', " &
             "CustNum TEXT DEFAULT '', ShipTo TEXT DEFAULT '', Message TEXT DEFAULT '', CreateDt TEXT DEFAULT '', Route TEXT DEFAULT '', " &
             "PONum TEXT DEFAULT '', Source TEXT DEFAULT '', DefaultCR TEXT DEFAULT '', ShipDate TEXT DEFAULT '', " &

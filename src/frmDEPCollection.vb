@@ -129,7 +129,6 @@ Public Class frmDEPCollection
             txtFilename.Text = objSettings.strPathFileLoadCS3070
 
             'CDREAN 8 Scanning
-            SaveSetting("ZALVERIA", "ScanSettings", "CDREAN8enabled", chkCDREAN8.Checked)
             Me.chkCDREAN8.Checked = objSettings.blnCDREAN8enabled
 
             'Add items not in file

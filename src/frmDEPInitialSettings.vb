@@ -58,8 +58,13 @@ Public Class frmDEPInitialSettings
 
     ''' <summary>
     ''' Hides this form and shows the main window; closing the main window ends the program.
+    ''' Opened as a dialog from the main window, it closes instead.
     ''' </summary>
     Private Sub OpenMain()
+        If Me.Modal Then
+            Me.Close()
+            Exit Sub
+        End If
         Me.Hide()
         If Application.OpenForms.OfType(Of frmDEPmain).Any Then Exit Sub
         Dim frm As New frmDEPmain

@@ -1477,9 +1477,9 @@ Partial Public Class frmDEPOrderEdit
                     Opticon.csp2.SetTime(Now)
                     mclsBarCodes = modOpticon.getBarcodes(CInt(Val(objSettings.strColDevPort)), lngError)
                 Case ScanType.TextFile
-                    mclsBarCodes = getBarcodesViaText("C:\CALRODOR", "DEItems.txt", lngError)
+                    mclsBarCodes = getBarcodesViaText(Path.GetDirectoryName(objSettings.strPathFileLoadText), Path.GetFileName(objSettings.strPathFileLoadText), lngError)
                 Case ScanType.CSVFile
-                    mclsBarCodes = getBarcodesViaCSV("C:\CALRODOR", "DEItems.csv", lngError)
+                    mclsBarCodes = getBarcodesViaCSV(Path.GetDirectoryName(objSettings.strPathFileLoadCSV), Path.GetFileName(objSettings.strPathFileLoadCSV), lngError)
                 Case ScanType.Motorola3070
                     mclsBarCodes = modMotorola.getBarcodes()
                     lngError = If(mclsBarCodes.barCodes.Count = 0, 2, 0)
@@ -1526,6 +1526,7 @@ Partial Public Class frmDEPOrderEdit
         Dim strInvalidItems As String = ""
         Dim strUnit As String = "0"
         Dim blnAdd As Boolean = True
+        Dim blnFound As Boolean
 
         Try
             objSQLScanner.DeleteScansForOrder(objSettings.objSelOrder.IntOrderID)
@@ -1543,10 +1544,14 @@ Partial Public Class frmDEPOrderEdit
                     Case "U"
                         strInvalidItems &= strScanCode & "  " & strSymbology & "  Unit Changed for " & objItem.strItemNum & "  " & objItem.strItem & vbCrLf
                     Case Else
+                        ' A new item each scan: a code not found is reported and not added, unless
+                        ' the setting loads it as an item not in file.
+                        objItem = New clsSQLItem
                         objItem.FindViaDACLogic(strScanCode, strSymbology)
-                        If Not objSQLScanner.AddScanWithItem(i, strScanCode, strSymbology, objItem.strItemNum) Then strInvalidItems &= "Invalid UPC: " & strScanCode & vbCrLf
+                        blnFound = objItem.intCount > 0 OrElse objSettings.blnAddItemsNotInFile
+                        If Not blnFound OrElse Not objSQLScanner.AddScanWithItem(i, strScanCode, strSymbology, objItem.strItemNum) Then strInvalidItems &= "Invalid UPC: " & strScanCode & vbCrLf
                         strUnit = CStr(objItem.DetermineSalesOrderUnit(0))
-                        If Not objSettings.objSelOrder.ObjLines.AddItem(objItem, 1, strUnit) Then strInvalidItems &= "Didn't Add: " & strScanCode & vbCrLf
+                        If Not blnFound OrElse Not objSettings.objSelOrder.ObjLines.AddItem(objItem, 1, strUnit) Then strInvalidItems &= "Didn't Add: " & strScanCode & vbCrLf
                         blnAdd = True
                 End Select
             Next

@@ -470,6 +470,7 @@ Partial Public Class FrmZALVERIAOrderEdit
         Dim objSQLScanner As clsSQLScanner
         Dim lngQtyTemp As Integer
         Dim blnAdd As Boolean
+        Dim blnFound As Boolean
 
         Try
             strScanCode = ""
@@ -517,13 +518,16 @@ Partial Public Class FrmZALVERIAOrderEdit
                             strInvalidItems += .barCodes(i).barcode & "  " & .barCodes(i).readableSymbology & "  Unit Changed for " & objItem.strItemNum & "  " & objItem.strItem
                         Case Else
                             'If the code doesn't start with Q or U, then it is an item. 
+                            ' A new item each scan, so a code not found keeps nothing of the one
+                            ' before; it is reported and not added, unless the setting loads it as
+                            ' an item not in file.
+                            objItem = New clsSQLItem
                             objItem.FindViaDACLogic(strScanCode, strSymbology)
-                            ' A failed lookup is only recorded; AddScanToOrder below still tries
-                            ' to add the line.
-                            If Not objSQLScanner.AddScanWithItem(i, strScanCode, strSymbology, objItem.strItemNum) Then
+                            blnFound = objItem.intCount > 0 OrElse objSettings.blnAddItemsNotInFile
+                            If Not blnFound OrElse Not objSQLScanner.AddScanWithItem(i, strScanCode, strSymbology, objItem.strItemNum) Then
                                 strInvalidItems += "Invalid UPC: " & strScanCode & vbCrLf
                             End If
-                            If Not AddScanToOrder(objItem) Then
+                            If Not blnFound OrElse Not AddScanToOrder(objItem) Then
                                 strInvalidItems += "Didn't Add: " & strScanCode & vbCrLf
                             End If
                             ' Arms the next Q scan to replace this item's quantity rather than

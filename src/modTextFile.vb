@@ -15,7 +15,7 @@ Module modTextFile
             If Not System.IO.Directory.Exists(pstrPath) Then
                 System.IO.Directory.CreateDirectory(pstrPath)
             End If
-            pstrPathFile = pstrPath & "\" & pstrFile
+            pstrPathFile = Path.Combine(pstrPath, pstrFile)
             plngResult = 1 '"File Not Found"
             Dim bln As Boolean = System.IO.File.Exists(pstrPathFile)
             If Not bln Then
@@ -114,7 +114,7 @@ Module modTextFile
             If Not System.IO.Directory.Exists(pstrPath) Then
                 System.IO.Directory.CreateDirectory(pstrPath)
             End If
-            pstrPathFile = pstrPath & "\" & pstrFile
+            pstrPathFile = Path.Combine(pstrPath, pstrFile)
             plngResult = 1 '"File Not Found"
             Dim bln As Boolean = System.IO.File.Exists(pstrPathFile)
             If Not bln Then

@@ -88,6 +88,70 @@ Public Class DevicesTests
         End Using
     End Sub
 
+    ''' <summary>Mode Settings → Edit with the administrator the sign-in stand-in takes from the environment.</summary>
+    <Test>
+    Public Sub EnvironmentAdministratorSignsInAndTheSavedChangeIsKept()
+        Dim strOld As String = objSettings.strSlsmnNo
+        Dim strRefused As String = ""
+        objSettings.blnAdminMode = False
+        Environment.SetEnvironmentVariable("ZALVERIA_ADMIN_USER", "boss")
+        Environment.SetEnvironmentVariable("ZALVERIA_ADMIN_PASSWORD", "s3cret")
+        Try
+            objSettings.SaveModeSettings()
+            Using frm As New frmDEPMode
+                frm.Show()
+                TestEnv.WhenShown("frmDEPLogin",
+                    Sub(f)
+                        Dim frmLogin As frmDEPLogin = CType(f, frmDEPLogin)
+                        frmLogin.txtUser.Text = "boss"
+                        frmLogin.txtPassword.Text = "wrong"
+                        frmLogin.btnOK.PerformClick()
+                        strRefused = frmLogin.lblMessage.Text
+                        frmLogin.txtPassword.Text = "s3cret"
+                        frmLogin.btnOK.PerformClick()
+                        If f.Visible Then frmLogin.btnCancel.PerformClick()
+                    End Sub)
+                frm.btnEdit.PerformClick()
+                Assert.That(strRefused, [Is].EqualTo("Error : Login refused."))
+                Assert.That(frm.btnSave.Enabled, "signed in: edit mode")
+                frm.txtSlsmnNo.Text = "520008"
+                TestEnv.AnswerMsgBox(DialogResult.OK) ' the customer file is out of date
+                frm.btnSave.PerformClick()
+                frm.btnCancel.PerformClick()
+            End Using
+            Using frm As New frmDEPMode
+                frm.Show()
+                Assert.That(frm.txtSlsmnNo.Text, [Is].EqualTo("520008"))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("ZALVERIA_ADMIN_USER", Nothing)
+            Environment.SetEnvironmentVariable("ZALVERIA_ADMIN_PASSWORD", Nothing)
+            objSettings.blnAdminMode = False
+            objSettings.strSlsmnNo = strOld
+            objSettings.SaveModeSettings()
+        End Try
+    End Sub
+
+    ''' <summary>Collection Device: EAN8 unticked and saved stays unticked when the screen opens again.</summary>
+    <Test>
+    Public Sub UntickedEan8IsKeptAfterReopening()
+        Try
+            Using frm As New frmDEPCollection
+                frm.Show()
+                frm.btnEdit.PerformClick()
+                frm.chkCDREAN8.Checked = False
+                frm.btnSave.PerformClick()
+            End Using
+            Using frm As New frmDEPCollection
+                frm.Show()
+                Assert.That(frm.chkCDREAN8.Checked, [Is].False)
+            End Using
+            Assert.That(objSettings.blnCDREAN8enabled, [Is].False)
+        Finally
+            objSettings.blnCDREAN8enabled = True
+        End Try
+    End Sub
+
     <Test>
     Public Sub TestConnectionSendsTestFileOrReportsHostError()
         Using frm As New frmDEPMode

@@ -30,7 +30,7 @@ Public Class HostTests
         objSettings.blnDACClasses = False
         objSettings.blnShowPricing = False
         objSettings.blnDACOffice = False
-        objSettings.strDACOfficePath = Path.Combine(TestEnv.Folder, "DACOffice")
+        ' The settings' own office folder (C:/DAC/DACOffice under the working folder here), made as the README says.
         Directory.CreateDirectory(objSettings.strDACOfficePath)
         For Each strFile As String In Directory.GetFiles(objSettings.strLocalExportPath)
             File.Delete(strFile)
@@ -185,6 +185,18 @@ Public Class HostTests
             Assert.That(Column("select CUSTNUM || '/' || ITEMNO from CUSTHIST"), [Is].EqualTo({"000100/100200"}))
             Assert.That(Column("select StoreName from VOIDS"), [Is].EqualTo({"CORNER MARKET"}))
             Assert.That(frm.lblDOCnt.Text, [Is].EqualTo("1"))
+            Assert.That(frm.lblDODate.Text, [Is].Not.EqualTo("Never"))
+        End Using
+    End Sub
+
+    ''' <summary>A failed office download shows the FTP object's download log, not an empty box.</summary>
+    <Test>
+    Public Sub UpdateDOReportsShowsTheDownloadLogWhenTheOfficeFolderIsMissing()
+        objSettings.blnDACOffice = True
+        Directory.Delete(Path.Combine(Host, "DACOFF"), True)
+        TestEnv.AnswerMsgBox(DialogResult.OK)
+        Using frm As frmDEPmain = Click("btnDOUpdate")
+            Assert.That(frm.rtbNotes.Text, Does.Contain("Error : Couldn't Change to Remote Directory: /DACEXP/DACOFF"))
         End Using
     End Sub
 
@@ -279,6 +291,25 @@ Public Class HostTests
         Assert.That(objSettings.objHostServer.ActivateAccount(False), [Is].False)
         Assert.That(objSettings.objHostServer.strError, Does.Contain("Could not download"))
         Assert.That(File.Exists(objSettings.strRCVDataPathFile), [Is].False)
+    End Sub
+
+    ''' <summary>Mode Settings → Activate: the device record and then the settings file the host holds for it.</summary>
+    <Test>
+    Public Sub ActivateReadsTheDownloadedSettingsFile()
+        PutOnHost("DEVICES", "S12A.DAT", "Device record")
+        PutOnHost("DEVICES", "S12A.INI", "[Mode]")
+        objSettings.SaveModeSettings()
+        Dim strShown As String = ""
+        Using frm As New frmDEPMode
+            frm.Show()
+            TestEnv.WhenShown("MessageBoxForm", Sub(f)
+                                                    strShown = TestEnv.MsgBoxText(f)
+                                                    f.DialogResult = DialogResult.OK
+                                                End Sub)
+            frm.btnActivate.PerformClick()
+        End Using
+        Assert.That(strShown, [Is].EqualTo("Account activated and settings initialized."))
+        Assert.That(File.Exists(objSettings.strRCVINIPathFile), [Is].False, "the settings file read is removed")
     End Sub
 
     ''' <summary>A bad zip on the host: the unzip failure is shown and nothing is loaded from it.</summary>

@@ -228,4 +228,30 @@ Public Class MainWindowTests
         Assert.That(TestEnv.Query("select count(*) from ORDERS").Rows(0)(0), [Is].EqualTo(2))
     End Sub
 
+    ''' <summary>Initial Settings (Cancel) and Host Connect (OK) close as dialogs and give the main window back.</summary>
+    <Test>
+    Public Sub InitialSettingsAndHostConnectDialogsCloseBackToTheMainWindow()
+        Using frm As frmDEPmain = ShowMain()
+            For Each objCase As KeyValuePair(Of ToolStripMenuItem, String) In New Dictionary(Of ToolStripMenuItem, String) From {
+                    {frm.InitialSettingsToolStripMenuItem, "btnCancel"}, {frm.HostConnectToolStripMenuItem, "btnOK"}}
+                Dim blnReturned As Boolean = False, blnStuck As Boolean = False
+                TestEnv.WhenShown("frmDEPInitialSettings",
+                    Sub(f)
+                        CType(f.GetType().GetProperty(objCase.Value, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Button).PerformClick()
+                        ' A dialog that is only hidden keeps ShowDialog waiting: closed here after 2 s so the test can fail.
+                        Dim tmr As New Timer With {.Interval = 2000}
+                        AddHandler tmr.Tick, Sub()
+                                                 tmr.Dispose()
+                                                 If Not blnReturned Then blnStuck = True : f.Close()
+                                             End Sub
+                        tmr.Start()
+                    End Sub)
+                objCase.Key.PerformClick()
+                blnReturned = True
+                Assert.That(blnStuck, [Is].False, objCase.Key.Text)
+                Assert.That(frm.Enabled, objCase.Key.Text)
+            Next
+        End Using
+    End Sub
+
 End Class

@@ -218,4 +218,95 @@ Public Class OrderEntryV1Tests
         Assert.That(Lines(), [Is].Empty)
     End Sub
 
+    ''' <summary>Credit reasons from the settings are listed whole, and the one chosen is saved on the line.</summary>
+    <Test>
+    Public Sub CreditReasonsAreListedAndTheChosenOneIsSavedOnTheLine()
+        Dim strOldReasons As String = objSettings.strReasons
+        Dim astrListed() As String = Nothing
+        objSettings.strReasons = "D-Damaged,S-Short,E-Expired"
+        Try
+            NewOrder(Sub(frm)
+                         KeyIn(frm.txtCustNo, "1234")
+                         KeyIn(frm.txtItemNo, "654321")
+                         KeyIn(frm.txtQty, "3")
+                         TestEnv.WhenShown("frmDEPLineReason",
+                             Sub(f)
+                                 Dim frmReason As frmDEPLineReason = CType(f, frmDEPLineReason)
+                                 astrListed = frmReason.cboReason.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray
+                                 frmReason.cboReason.SelectedIndex = 1
+                                 frmReason.btnSave.PerformClick()
+                                 If f.Visible Then f.Close()
+                             End Sub)
+                         frm.GetType().GetMethod("dgLines_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.dgLines, New DataGridViewCellEventArgs(frm.dgLines.Columns("CR").Index, 0)})
+                     End Sub)
+        Finally
+            objSettings.strReasons = strOldReasons
+        End Try
+
+        Assert.That(astrListed, [Is].EqualTo({"D-Damaged", "S-Short", "E-Expired"}))
+        Assert.That(TestEnv.Query("select CR from ORDERLINES").Rows(0)(0), [Is].EqualTo("S"))
+    End Sub
+
+    ''' <summary>Device history: the customer's sent order shows its quantity under its entry date.</summary>
+    <Test>
+    Public Sub DeviceHistoryShowsTheSentQuantityUnderItsDate()
+        Dim dt As DataTable = Nothing
+        NewOrder(Sub(frm)
+                     TestEnv.Sql("insert into ORDERS (OrderID, EntryDt, Whse, CustNum, Status, Type) values (500, '2026-11-30', '1', '001234', 2, 0)")
+                     TestEnv.Sql("insert into ORDERLINES (OrderID, LineNum, Whse, ItemNum, Qty, Unit) values (500, 1, '1', '654321', 4, 1)")
+                     KeyIn(frm.txtCustNo, "1234")
+                     TestEnv.WhenShown("frmDEPDeviceHistory",
+                         Sub(f)
+                             dt = CType(CType(f, frmDEPDeviceHistory).dgItems.DataSource, DataTable)
+                             f.Close()
+                         End Sub)
+                     frm.TabControl1.SelectedTab = frm.TabPage4
+                     frm.btnHistory.PerformClick()
+                 End Sub)
+
+        ' Columns 0 to 31 are the line and item; one date column follows.
+        Assert.That(dt.Columns.Count, [Is].EqualTo(33))
+        Assert.That(dt.Rows(0)("ItemNum"), [Is].EqualTo("654321"))
+        Assert.That(CInt(dt.Rows(0)(32)), [Is].EqualTo(4))
+    End Sub
+
+    ''' <summary>
+    ''' Load From Scanner with a CSV file at the settings' own path: the known UPC is added with its
+    ''' quantity, the unknown code is reported and adds nothing, and Clear deletes the file read.
+    ''' </summary>
+    <Test>
+    Public Sub ScannerCsvAddsKnownCodesReportsUnknownOnesAndClearDeletesIt()
+        Dim strFile As String = objSettings.strPathFileLoadCSV
+        Dim intPrevType As Integer = objSettings.intScanType
+        Dim strShown As String = ""
+        Dim strSecond As String = ""
+        Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(strFile)))
+        File.WriteAllLines(strFile, {"012345678905,3", "099999999991,5"})
+        objSettings.intScanType = ScanType.CSVFile
+        Try
+            NewOrder(Sub(frm)
+                         TestEnv.Sql("delete from SCANS")
+                         TestEnv.Sql("insert into SCANS (UPC, ItemNum, Unit) values (@p0, '654321', '1')", "012345678905".PadRight(15))
+                         KeyIn(frm.txtCustNo, "1234")
+                         TestEnv.WhenShown("MessageBoxForm", Sub(f)
+                                                                 strShown = TestEnv.MsgBoxText(f)
+                                                                 f.DialogResult = DialogResult.OK
+                                                             End Sub)
+                         frm.btnScannerDump.PerformClick()
+                         TestEnv.AnswerMsgBox(DialogResult.Yes)
+                         frm.btnScannerClear.PerformClick()
+                         frm.btnScannerDump.PerformClick()
+                         strSecond = frm.lblMessage.Text
+                     End Sub)
+        Finally
+            objSettings.intScanType = intPrevType
+        End Try
+
+        Assert.That(strShown, Does.Contain("Invalid UPC: 099999999991").And.Contain("Didn't Add: 099999999991"))
+        Assert.That(Lines(), [Is].EqualTo("654321:3"))
+        Assert.That(TestEnv.Query("select count(*) from Scanner where Barcode like '0999%'").Rows(0)(0), [Is].EqualTo(0))
+        Assert.That(File.Exists(strFile), [Is].False, "Clear deletes the file that was read")
+        Assert.That(strSecond, [Is].EqualTo("Error : The scanner or scan file could not be found."))
+    End Sub
+
 End Class

@@ -197,31 +197,43 @@ Public Class OrderEntryV2Tests
         Assert.That({dr("PONum"), dr("Message"), dr("Route")}, [Is].EqualTo({"PO-77", "Back door", "R12"}))
     End Sub
 
+    ''' <summary>
+    ''' Load From Scanner with a text file at the settings' own path: known codes are added with their
+    ''' quantities, an unknown code is reported and adds nothing, and Clear deletes the file read.
+    ''' </summary>
     <Test>
-    Public Sub TextFileDumpAddsItsLinesAndClearDeletesTheFile()
+    Public Sub TextFileDumpAddsKnownCodesReportsUnknownOnesAndClearDeletesTheFile()
         LoadData()
-        Dim strFile As String = Path.Combine(TestEnv.Folder, "DEItems.txt")
-        File.WriteAllText(strFile, "100001" & vbTab & "4" & vbCrLf & UPC & vbTab & "2" & vbCrLf)
-        Dim fld As FieldInfo = objSettings.GetType().GetField("mstrPathFileLoadText", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim objPrevPath As Object = fld.GetValue(objSettings)
+        Dim strFile As String = objSettings.strPathFileLoadText
+        Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(strFile)))
+        File.WriteAllText(strFile, "100001" & vbTab & "4" & vbCrLf & UPC & vbTab & "2" & vbCrLf & "099999999991" & vbTab & "5" & vbCrLf)
         Dim intPrevType As Integer = objSettings.intScanType
-        fld.SetValue(objSettings, strFile)
+        Dim strShown As String = ""
         objSettings.intScanType = ScanType.TextFile
         Try
             NewOrder(Sub(frm)
                          TypeCustomer(frm, "1001")
+                         TestEnv.WhenShown("MessageBoxForm", Sub(f)
+                                                                 strShown = TestEnv.MsgBoxText(f)
+                                                                 f.DialogResult = DialogResult.OK
+                                                             End Sub)
                          frm.BtnScannerDump.PerformClick()
                          Dim dt As DataTable = Lines()
                          Assert.That(dt.Rows.Count, [Is].EqualTo(2), frm.LblMessage.Text)
                          Assert.That({dt.Rows(0)("Item"), dt.Rows(0)("Qty"), dt.Rows(1)("Item"), dt.Rows(1)("Qty")}, [Is].EqualTo({"100001", 4, "100002", 2}))
                          Assert.That(frm.DgLines.Rows.Count, [Is].EqualTo(2))
+                         Assert.That(strShown, Does.Contain("Invalid UPC: 099999999991").And.Contain("Didn't Add: 099999999991"))
+                         Assert.That(TestEnv.Query("select count(*) from Scanner where Barcode like '0999%'").Rows(0)(0), [Is].EqualTo(0))
 
                          TestEnv.AnswerMsgBox(DialogResult.Yes)
                          frm.BtnScannerClear.PerformClick()
                          Assert.That(File.Exists(strFile), [Is].False, "clear deletes the file the dump read")
+                         TestEnv.AnswerMsgBox(DialogResult.OK) ' File NOT Found
+                         frm.BtnScannerDump.PerformClick()
+                         Assert.That(frm.LblMessage.Text, Does.Contain("could not be found"))
+                         Assert.That(Lines().Rows.Count, [Is].EqualTo(2))
                      End Sub)
         Finally
-            fld.SetValue(objSettings, objPrevPath)
             objSettings.intScanType = intPrevType
         End Try
     End Sub

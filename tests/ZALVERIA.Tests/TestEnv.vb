@@ -79,6 +79,11 @@ Public Class TestEnv
         tmr.Start()
     End Sub
 
+    ''' <summary>The text of a MsgBox's form (Mono's MessageBoxForm keeps it in msgbox_text).</summary>
+    Public Shared Function MsgBoxText(frm As Form) As String
+        Return CStr(frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm))
+    End Function
+
     ''' <summary>Answers the next MsgBox with presult (OK, Cancel, Yes, No …).</summary>
     Public Shared Sub AnswerMsgBox(presult As DialogResult)
         WhenShown("MessageBoxForm", Sub(frm) frm.DialogResult = presult)
