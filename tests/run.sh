@@ -16,7 +16,7 @@ trap 'kill $ftp_pid 2>/dev/null; rm -rf "$work"' EXIT
 sleep 1
 
 runner=$(ls -d ~/.nuget/packages/nunit.consolerunner/3.16.3/tools/nunit3-console.exe)
-(cd "$work" && HOME="$work/home" timeout 1500 xvfb-run -a mono "$runner" --noheader --inprocess --workers=1 \
+(cd "$work" && HOME="$work/home" MONO_IOMAP=all timeout 1500 xvfb-run -a mono "$runner" --noheader --inprocess --workers=1 \
     --result="$work/result.xml" "$root/tests/ZALVERIA.Tests/bin/Release/net48/ZALVERIA.Tests.dll" "$@")
 rc=$?
 if [ -f "$work/result.xml" ]; then
