@@ -109,7 +109,7 @@ Public Class DevicesTests
                         strRefused = frmLogin.lblMessage.Text
                         frmLogin.txtPassword.Text = "s3cret"
                         frmLogin.btnOK.PerformClick()
-                        If f.Visible Then frmLogin.btnCancel.PerformClick()
+                        If frmLogin.DialogResult <> DialogResult.OK Then frmLogin.btnCancel.PerformClick()
                     End Sub)
                 frm.btnEdit.PerformClick()
                 Assert.That(strRefused, [Is].EqualTo("Error : Login refused."))
