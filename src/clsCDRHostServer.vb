@@ -1149,7 +1149,6 @@ Public Class clsCDRHostServer
         End Try
         Return blnNoError
     End Function
-    Private mstrDOLog As String = ""
     Public ReadOnly Property strDOLog() As String
         Get
             Return mobjFTP.strDOLog
