@@ -217,7 +217,7 @@ Partial Public Class frmDEPmain
         Dim objHost As clsCDRHostServer = objSettings.objHostServer
         For Each objTest As KeyValuePair(Of String, Func(Of Boolean)) In New Dictionary(Of String, Func(Of Boolean)) From {
                 {"FTP connection", AddressOf objHost.TestFTPConnection},
-                {"Order folder", AddressOf objHost.TestRCVConnection},
+                {"Order folder", AddressOf objHost.TestDeviceCnn},
                 {"Upload", AddressOf objHost.TestFTPUpload}}
             If objTest.Value.Invoke() Then
                 strMessage(objTest.Key & ": OK")

@@ -210,16 +210,18 @@ Public Class HostTests
         End Using
     End Sub
 
-    ''' <summary>Host Connect: after the settings dialog the FTP, order folder and upload tests run on the host.</summary>
+    ''' <summary>Host Connect on an activated device: the FTP, device record and upload tests run on the host.</summary>
     <Test>
     Public Sub HostConnectMenuRunsTheHostTests()
+        PutOnHost("DEVICES", "S12A.DAT", "Activated")
         Using frm As New frmDEPmain
             frm.Show()
             TestEnv.WhenShown("frmDEPInitialSettings", Sub(f) f.Close())
             frm.HostConnectToolStripMenuItem.PerformClick()
             Application.DoEvents()
             Assert.That(File.Exists(Path.Combine(Host, "COPY", "Test.DAT")), "upload test")
-            Assert.That(File.Exists(Path.Combine(Host, "COPY", "S12A.DAT")), "order folder test")
+            Assert.That(File.ReadAllText(Path.Combine(Host, "DEVICES", "S12A.DAT")), Does.Contain("Test file sent"), "device test")
+            Assert.That(frm.rtbNotes.Text, Does.Contain("Order folder: OK"))
             Assert.That(frm.picCnnOnline.Visible, [Is].True)
         End Using
     End Sub
