@@ -141,6 +141,9 @@ Public Class ClsCDRLabelVersion
 			Return ""
 		End If
 
+		Dim bmp As Bitmap = Nothing
+		Dim g As Graphics = Nothing
+
 		Try
 			'Set up the base graphics 
 			Dim intBaseX As Integer = CInt((0))
@@ -150,8 +153,8 @@ Public Class ClsCDRLabelVersion
 			Dim intBaseWidth As Integer = CInt(pobjSheet.SngLabWidthPixels)
 			Dim intBaseHeight As Integer = CInt(pobjSheet.SngLabHeightPixels)
 
-			Dim bmp As Bitmap = New Bitmap(intBaseWidth, intBaseHeight)
-			Dim g As Graphics = Graphics.FromImage(bmp)
+			bmp = New Bitmap(intBaseWidth, intBaseHeight)
+			g = Graphics.FromImage(bmp)
 			g.FillRectangle(New SolidBrush(Color.White), intBaseX, intBaseY, intBaseWidth, intBaseHeight)
 			Dim pnBlack As Pen = New Pen(Color.Black, 1)
 
@@ -190,42 +193,43 @@ Public Class ClsCDRLabelVersion
 						' The barcode file is drawn scaled into the row's XPos, YPos, Width
 						' and Height. The path used is the one the Create function returned,
 						' which may carry a time suffix.
-						g.DrawImage(New Bitmap(strBarcodeFilename), pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
+						DrawImageFile(g, strBarcodeFilename, pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
 					Case "Item#-3OF9"
 						strBarcodeFilename = objSettings.strRetailLabelsPath & "\x3OF9-" & str8DigitNumber & ".gif"
 						intBarcodeWidth = pdr("Width")
 						intBarcodeHeight = pdr("Height")
 						strBarcodeFilename = Create3OF9BarcodeFile(strBarcodeFilename, str8DigitNumber, intBarcodeWidth, intBarcodeHeight)
-						g.DrawImage(New Bitmap(strBarcodeFilename), pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
+						DrawImageFile(g, strBarcodeFilename, pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
 					Case "Item#-MSIPlessey"
 						str3OF9BC = ConvertToMSIBarcode(str8DigitNumber)
 						strBarcodeFilename = objSettings.strRetailLabelsPath & "\xMSI-" & str3OF9BC & ".gif"
 						intBarcodeWidth = pdr("Width")
 						intBarcodeHeight = pdr("Height")
 						strBarcodeFilename = CreateMSIBarcodeFile(strBarcodeFilename, str3OF9BC, intBarcodeWidth, intBarcodeHeight)
-						g.DrawImage(New Bitmap(strBarcodeFilename), pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
+						DrawImageFile(g, strBarcodeFilename, pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
 					Case "UPC#-UPCA"
 						str12DigitUPC = DetermineRetailUPCNumber(1, pdrRetailData)
-						strBarcodeFilename = objSettings.strRetailLabelsPath & "\xUPCA-" & strData & ".gif"
+						strBarcodeFilename = objSettings.strRetailLabelsPath & "\xUPCA-" & str12DigitUPC & ".gif"
 						intBarcodeWidth = pdr("Width")
 						intBarcodeHeight = pdr("Height")
 						strBarcodeFilename = CreateUPCABarcodeFile(strBarcodeFilename, str12DigitUPC, intBarcodeWidth, intBarcodeHeight)
-						g.DrawImage(New Bitmap(strBarcodeFilename), pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
+						DrawImageFile(g, strBarcodeFilename, pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
 					Case "UPC#-SSU-UPCA"
 						' The SSU fields use the configured unit when intUPCUnitIndex is above
 						' 0. They fall back to the standard selling unit (unit 0) when that
 						' gives nothing.
+						str12DigitUPC = ""
 						If mintUPCUnitIndex > 0 Then
 							str12DigitUPC = DetermineRetailUPCNumber(mintUPCUnitIndex, pdrRetailData)
 						End If
 						If str12DigitUPC.Trim.Length = 0 Then
 							str12DigitUPC = DetermineRetailUPCNumber(0, pdrRetailData)
 						End If
-						strBarcodeFilename = objSettings.strRetailLabelsPath & "\xUPCA-" & strData & ".gif"
+						strBarcodeFilename = objSettings.strRetailLabelsPath & "\xUPCA-" & str12DigitUPC & ".gif"
 						intBarcodeWidth = pdr("Width")
 						intBarcodeHeight = pdr("Height")
 						strBarcodeFilename = CreateUPCABarcodeFile(strBarcodeFilename, str12DigitUPC, intBarcodeWidth, intBarcodeHeight)
-						g.DrawImage(New Bitmap(strBarcodeFilename), pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
+						DrawImageFile(g, strBarcodeFilename, pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
 					Case Else
 						' Only the exact value "Red" gives red text; anything else is black.
 						If pdr("FontColor") = "Red" Then
@@ -286,6 +290,7 @@ Public Class ClsCDRLabelVersion
 								strData = DetermineRetailUPCNumber(1, pdrRetailData)
 								fnt = New Font(strFontName, sngFontSize)
 							Case "UPC#-SSU-AllTwelve"
+								strData = ""
 								If mintUPCUnitIndex > 0 Then
 									strData = DetermineRetailUPCNumber(mintUPCUnitIndex, pdrRetailData)
 								End If
@@ -352,13 +357,11 @@ Public Class ClsCDRLabelVersion
 								strData = pdrRetailData("GRet").ToString.Trim
 							Case Else
 								strData = pdr("Field").ToString.Trim
-								' Any other field name must pass these Substring calls: a name
-								' shorter than 7 characters that does not start with "User"
-								' throws and stops the label. After "User" one separator
-								' character is dropped, e.g. "User:Fresh" shows "Fresh".
-								If strData.Substring(0, 4) = "User" Then
+								' After "User" one separator character is dropped, e.g.
+								' "User:Fresh" shows "Fresh".
+								If strData.StartsWith("User", StringComparison.Ordinal) Then
 									strData = strData.Substring(5, strData.Length - 5)
-								ElseIf strData.Substring(0, 7) = "Graphic" Then
+								ElseIf strData.StartsWith("Graphic", StringComparison.Ordinal) Then
 									' The logo check ignores case, so "Graphic:logo.png" is
 									' also skipped when blnExcludeLogo is set.
 									If strData.ToUpper = "GRAPHIC:LOGO.PNG" AndAlso blnExcludeLogo Then
@@ -381,7 +384,7 @@ Public Class ClsCDRLabelVersion
 										' without setting StrError, and the rest of the label
 										' still draws.
 										Try
-											g.DrawImage(New Bitmap(strGraphicFilename), pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
+											DrawImageFile(g, strGraphicFilename, pdr("XPos"), pdr("YPos"), pdr("Width"), pdr("Height"))
 										Catch ex As Exception
 										End Try
 									End If
@@ -390,15 +393,19 @@ Public Class ClsCDRLabelVersion
 								Else
 									' Unrecognised field names are drawn as their own text in
 									' red.
+									br.Dispose()
 									br = New SolidBrush(Color.Red)
 								End If
 						End Select
 						' Empty text draws nothing.
 						If strData.Length > 0 Then
+							If fnt IsNot Nothing Then fnt.Dispose()
 							fnt = New Font(strFontName, sngFontSize)
 							Dim rectf As RectangleF = New RectangleF(CSng(pdr("XPos")), CSng(pdr("YPos")), CSng(pdr("Width")), CSng(pdr("Height")))
 							g.DrawString(strData, fnt, br, rectf, sf)
 						End If
+						If fnt IsNot Nothing Then fnt.Dispose()
+						br.Dispose()
 				End Select
 			Next
 
@@ -426,10 +433,18 @@ Public Class ClsCDRLabelVersion
 			' On any failure the default path is still returned with StrError set, and that
 			' file may not have been written by this call.
 			mstrError = ex.Message
+			If g IsNot Nothing Then g.Dispose()
+			If bmp IsNot Nothing Then bmp.Dispose()
 			Return strGIFpath
 		End Try
 
 	End Function
+
+	Private Sub DrawImageFile(g As Graphics, pstrFilename As String, px As Object, py As Object, pw As Object, ph As Object)
+		Using bmpFile As Bitmap = New Bitmap(pstrFilename)
+			g.DrawImage(bmpFile, px, py, pw, ph)
+		End Using
+	End Sub
 	'---------------------------------------------------------------------------------------------
 	Public Function CalculateRetailDataString(pstrData As String, prow As DataRow) As String
 		' Each placeholder is replaced from its column, e.g. "[QM2] per [UM2]" with QM2 12 and
@@ -460,7 +475,9 @@ Public Class ClsCDRLabelVersion
 		Try
 			Select Case pintUnit
 				Case 0  'Standard Selling Unit
-					strReturn = DetermineRetailUPCNumber(CInt(pdr("stdsell").ToString.Trim), pdr)
+					If CInt(pdr("stdsell").ToString.Trim) <> 0 Then
+						strReturn = DetermineRetailUPCNumber(CInt(pdr("stdsell").ToString.Trim), pdr)
+					End If
 				Case 1
 					strReturn = pdr("UPC1").ToString.Trim
 				Case 2
@@ -511,7 +528,9 @@ Public Class ClsCDRLabelVersion
 		Try
 			Select Case pintUnit
 				Case 0  'Standard Selling Unit
-					strReturn = DetermineRetailUPCNumber(CInt(pdr("StdSell").ToString.Trim), pdr)
+					If CInt(pdr("StdSell").ToString.Trim) <> 0 Then
+						strReturn = DetermineRetailUPCNumber(CInt(pdr("StdSell").ToString.Trim), pdr)
+					End If
 				Case 1
 					strReturn = pdr("UPC1").ToString.Trim
 				Case 2
