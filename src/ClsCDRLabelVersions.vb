@@ -69,19 +69,26 @@ Public Class ClsCDRLabelVersions
             Using _TmpCn As New SQLiteConnection(objSettings.objDatabase.strConn)
                 _TmpCn.Open()
                 Dim _TmpCmd As SQLiteCommand = _TmpCn.CreateCommand()
-                strSQL = "SELECT (VersionID || ':' || Name) as IDName FROM LabelVersions WHERE SheetID = " & pintSheetID & " and Type=@Type ORDER BY Name "
-                _TmpCmd.CommandText = strSQL
-                _TmpCmd.Parameters.AddWithValue("@Type", pstrType)
-                odr = _TmpCmd.ExecuteReader()
-                ' An exception while loading is ignored here. The method still returns True, and
-                ' the table holds whatever rows were read.
+                odr = Nothing
                 Try
-                    mdtLabelVersions.Load(odr)
-                    AddToLog(" LabelVersions Loaded: " & mdtLabelVersions.Rows.Count)
-                Catch ex As Exception
+                    strSQL = "SELECT (VersionID || ':' || Name) as IDName FROM LabelVersions WHERE SheetID = " & pintSheetID & " and Type=@Type ORDER BY Name "
+                    _TmpCmd.CommandText = strSQL
+                    _TmpCmd.Parameters.AddWithValue("@Type", pstrType)
+                    odr = _TmpCmd.ExecuteReader()
+                    ' An exception while loading is ignored here. The method still returns True, and
+                    ' the table holds whatever rows were read.
+                    Try
+                        mdtLabelVersions.Load(odr)
+                        AddToLog(" LabelVersions Loaded: " & mdtLabelVersions.Rows.Count)
+                    Catch ex As Exception
 
+                    End Try
+                Finally
+                    If odr IsNot Nothing Then
+                        odr.Dispose()
+                    End If
+                    _TmpCmd.Dispose()
                 End Try
-                _TmpCmd.Dispose()
                 _TmpCmd = Nothing
             End Using
             blnRetVal = True
@@ -291,6 +298,7 @@ Public Class ClsCDRLabelVersions
                     End Try
 
                 Loop
+                odr.Close()
                 _TmpCmd.Dispose()
                 _TmpCmd = Nothing
             End Using
@@ -459,7 +467,7 @@ Public Class ClsCDRLabelVersions
                 Dim _TmpCmd As SQLiteCommand = _TmpCn.CreateCommand()
                 _TmpCmd.CommandText = strSQL
                 _TmpCmd.Parameters.AddWithValue("@CustNum", pstrCustNum)
-                _TmpCmd.Parameters.AddWithValue("@ItemNum", pstrItems)
+                _TmpCmd.Parameters.AddWithValue("@ItemNum", pstrItems.Trim().Trim("'"c))
                 For intItem As Integer = 0 To lstItems.Count - 1
                     _TmpCmd.Parameters.AddWithValue("@Item" & intItem.ToString, lstItems(intItem))
                 Next
