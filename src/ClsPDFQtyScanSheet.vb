@@ -25,11 +25,11 @@ Public Class ClsPDFQtyScanSheet
             SetPortrait()                           'Set to portrait mode
             SetMargins(25, 25, 25, 25)              'Set the page margins to 25
             SetHeaders(10, 10, 10, 50)              'Set the header to 10 from the top of the page
-            PrintHeader()                           'Print the page header
-            PrintScans(pstrQtyPrefix)               'Print the Page Report Detail
-            PrintInstructions()
+            If Not PrintHeader() Then Return False  'Print the page header
+            If Not PrintScans(pstrQtyPrefix) Then Return False 'Print the Page Report Detail
+            If Not PrintInstructions() Then Return False
             SetFooter(10, 10, 10, 20)
-            PrintFooter()
+            If Not PrintFooter() Then Return False
 
             ObjDoc.Save(pstrPathFile)
 
