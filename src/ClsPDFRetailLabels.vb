@@ -351,7 +351,7 @@ Public Class ClsPDFRetailLabels
             Try
                 ObjDoc.Save(mstrPDFFileName)
             Catch ex As Exception
-                mstrPDFFileName = mstrPDFFileName.Replace(".PDF", "2.PDF")
+                mstrPDFFileName = mstrPDFFileName.Replace(".pdf", "2.pdf")
                 ObjDoc.Save(mstrPDFFileName)
             End Try
             ' Opens the saved PDF with whatever program the system associates with the file type.
@@ -567,11 +567,11 @@ Public Class ClsPDFRetailLabels
                             strData = strField
                             ' Field prefixes are "User:" (literal text after 5 characters),
                             ' "Graphic:" (file name after 8 characters) and "Calc:" (expression
-                            ' after 5 characters). A name shorter than the prefix being tested
-                            ' makes Substring throw, and the field is skipped.
-                            If strData.Substring(0, 4) = "User" Then
+                            ' after 5 characters). A name that starts with none of these
+                            ' prefixes is printed as literal text below.
+                            If strData.StartsWith("User", StringComparison.Ordinal) Then
                                 strData = strData.Substring(5, strData.Length - 5)
-                            ElseIf strData.Substring(0, 7) = "Graphic" Then
+                            ElseIf strData.StartsWith("Graphic", StringComparison.Ordinal) Then
                                 ' ToUpper makes the logo match case-insensitive. The empty branch
                                 ' means the logo is simply not drawn when BlnExcludeLogo is set.
                                 If strData.ToUpper = "GRAPHIC:LOGO.PNG" AndAlso BlnExcludeLogo Then
@@ -581,7 +581,7 @@ Public Class ClsPDFRetailLabels
                                     PrintGraphicFromFileNew(strData, x, y, w, h)
                                 End If
                                 strData = ""
-                            ElseIf strData.Substring(0, 4) = "Calc" Then
+                            ElseIf strData.StartsWith("Calc", StringComparison.Ordinal) Then
                                 strData = mobjLabelVersions.ObjLabelVersion.CalculateRetailDataString(strData.Substring(5, strData.Length - 5), prow)
                             Else
                                 ' An unrecognised field name is printed as its literal text in
