@@ -187,9 +187,9 @@ Public Class ClsPDFSOReceipt
             ' "Customer: " prefix.
             If (intW < 200) Then
                 ' Now is the moment the PDF is made, not a time stored on the order.
-                DrawText("Internal Order #: " & modDEPGlobals.objSettings.objSelOrder.IntOrderID & " on " & Now.ToString, "L", intL, intT, intW, modDEPGlobals.objSettings.objPDF.ObjFont.Height)
-            Else
                 DrawText("Order #: " & modDEPGlobals.objSettings.objSelOrder.IntOrderID & " on " & Now.ToString, "L", intL, intT, intW, modDEPGlobals.objSettings.objPDF.ObjFont.Height)
+            Else
+                DrawText("Internal Order #: " & modDEPGlobals.objSettings.objSelOrder.IntOrderID & " on " & Now.ToString, "L", intL, intT, intW, modDEPGlobals.objSettings.objPDF.ObjFont.Height)
             End If
 
             intT = intT + DblLineH
@@ -266,9 +266,9 @@ Public Class ClsPDFSOReceipt
 
             'line items
             For Each row As DataGridViewRow In pdgLines.Rows
-                ' Checked before drawing, so a row starting just above DblFooterStarts is still
-                ' drawn and runs 18 below it.
-                If (intT > DblFooterStarts) Then
+                ' Checked before drawing against the row's full 18, so a row that would run past
+                ' DblFooterStarts starts a new page.
+                If (intT + 18 > DblFooterStarts) Then
                     intPage = intPage + 1
                     Me.NewPage()
                     Me.PrintHeader()
@@ -286,14 +286,18 @@ Public Class ClsPDFSOReceipt
 
                 'upc may not be text
                 Try
-                    ' A Nothing UPC throws on ToString and falls back to the Item cell. That
-                    ' fallback has no inner Try, so a missing or empty Item ends the body through
-                    ' the outer Catch.
+                    ' A Nothing UPC throws on ToString and falls back to the Item cell. A missing
+                    ' or empty Item leaves the code blank.
                     strWU2 = row.Cells("UPC").Value.ToString
                     strWU = FormatFixedLenString(strWU2, intWU)
                 Catch ex As Exception
-                    strWU2 = row.Cells("Item").Value.ToString
-                    strWU = FormatFixedLenString(strWU2, intWU)
+                    Try
+                        strWU2 = row.Cells("Item").Value.ToString
+                        strWU = FormatFixedLenString(strWU2, intWU)
+                    Catch ex2 As Exception
+                        strWU2 = ""
+                        strWU = Space(intWU)
+                    End Try
                 End Try
 
                 'unit may not be text
@@ -361,6 +365,14 @@ Public Class ClsPDFSOReceipt
                 intL = DblMarginLeft
                 intT = intT + 10
             Next
+            ' The rule, total and footnote use 30 more; they move to a new page if that would
+            ' pass DblFooterStarts.
+            If (intT + 30 > DblFooterStarts) Then
+                intPage = intPage + 1
+                Me.NewPage()
+                Me.PrintHeader()
+                intT = DblHeaderBottomStop
+            End If
             intT = intT + 10
             DrawLine(intRT, intT, intR, intT) 'line above total
 
@@ -435,8 +447,8 @@ Public Class ClsPDFSOReceipt
 
             'line items
             For Each row As DataGridViewRow In pdgLines.Rows
-                ' Page break is checked before drawing, same as on letter.
-                If (intT > DblFooterStarts) Then
+                ' Page break is checked before drawing against the row's full 18, same as on letter.
+                If (intT + 18 > DblFooterStarts) Then
                     intPage = intPage + 1
                     Me.NewPage()
                     Me.PrintHeader()
@@ -452,13 +464,17 @@ Public Class ClsPDFSOReceipt
 
                 'upc may not be text
                 Try
-                    ' Nothing UPC falls back to Item. A missing Item ends the body through the
-                    ' outer Catch.
+                    ' Nothing UPC falls back to Item. A missing Item leaves the code blank.
                     strWU2 = row.Cells("UPC").Value.ToString
                     strWU = FormatFixedLenString(strWU2, intWU)
                 Catch ex As Exception
-                    strWU2 = row.Cells("Item").Value.ToString
-                    strWU = FormatFixedLenString(strWU2, intWU)
+                    Try
+                        strWU2 = row.Cells("Item").Value.ToString
+                        strWU = FormatFixedLenString(strWU2, intWU)
+                    Catch ex2 As Exception
+                        strWU2 = ""
+                        strWU = Space(intWU)
+                    End Try
                 End Try
 
                 'unit may not be text
@@ -521,6 +537,13 @@ Public Class ClsPDFSOReceipt
                 intL = DblMarginLeft
                 intT = intT + 10
             Next
+            ' The rule, total and footnote move to a new page if they would pass DblFooterStarts.
+            If (intT + 30 > DblFooterStarts) Then
+                intPage = intPage + 1
+                Me.NewPage()
+                Me.PrintHeader()
+                intT = DblHeaderBottomStop
+            End If
             intT = intT + 10
             ' The rule is recorded through objSettings.SetLine with the page number instead of
             ' DrawLine. intPage must count every NewPage above for that number to be right.
@@ -610,13 +633,17 @@ Public Class ClsPDFSOReceipt
 
                 'upc may not be text
                 Try
-                    ' Nothing UPC falls back to Item. A missing Item ends the body through the
-                    ' outer Catch.
+                    ' Nothing UPC falls back to Item. A missing Item leaves the code blank.
                     strWU2 = row.Cells("UPC").Value.ToString
                     strWU = FormatFixedLenString(strWU2, intWU)
                 Catch ex As Exception
-                    strWU2 = row.Cells("Item").Value.ToString
-                    strWU = FormatFixedLenString(strWU2, intWU)
+                    Try
+                        strWU2 = row.Cells("Item").Value.ToString
+                        strWU = FormatFixedLenString(strWU2, intWU)
+                    Catch ex2 As Exception
+                        strWU2 = ""
+                        strWU = Space(intWU)
+                    End Try
                 End Try
 
                 'unit may not be text
@@ -673,9 +700,9 @@ Public Class ClsPDFSOReceipt
                 Dim strW As String = ""
                 strW = strWU & " " & strWQ & " @" & strWP
                 DrawText(strW, "L", intL, intT, intRR - intEW, DblLineH)
-                ' Extended is left-aligned in this layout, while the total below is right-aligned
-                ' in the same 170 box.
-                DrawText(strWE, "L", intEL, intT, intEW, DblLineH)
+                ' Extended is right-aligned in the same 170 box as the total below, so the figures
+                ' line up.
+                DrawText(strWE, "R", intEL, intT, intEW, DblLineH)
 
                 intL = DblMarginLeft
                 intT = intT + 10
