@@ -603,6 +603,9 @@ Public Class DiaZALVERIA10Key
 
   Private Sub txtCust_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCust.GotFocus
     ' Focusing the customer box switches entry to the customer number.
+    If strField <> "Cust" Then
+      strData = ""
+    End If
     strField = "Cust"
     LoadUI()
   End Sub
