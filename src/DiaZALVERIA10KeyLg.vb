@@ -444,7 +444,7 @@ Public Class DiaZALVERIA10KeyLg
     Private Function ProcessEach() As Boolean
         Try
             ' Make sure an item is selected
-            If blnEnterItem Then
+            If blnEnterItem Or blnEnterCust Then
                 frmParent.PlayBeep()
                 LblMessage.Text = "Enter a valid item number before selecting each."
             Else
