@@ -82,9 +82,9 @@ Public Class DiaZALVERIAQty
             mstrPrevPrice = objSettings.objSelOrder.ObjLines.objSelLine.strPrice
             mstrPrevQty = objSettings.objSelOrder.ObjLines.objSelLine.strQty
             mstrPrevUnit = objSettings.objSelOrder.ObjLines.objSelLine.strUnit
-            ' The line's unit text is converted to Integer here. Text that does not convert
-            ' throws, and the catch below then skips the unit list, labels and placement.
-            mintSelUnit = objSettings.objSelOrder.ObjLines.objSelLine.strUnit
+            ' The line's unit text is converted to Integer here from its leading number; blank
+            ' text gives 0.
+            mintSelUnit = CInt(Val(objSettings.objSelOrder.ObjLines.objSelLine.strUnit))
             mstrPrevCR = objSettings.objSelOrder.ObjLines.objSelLine.strCR
             ' The combo must be filled before LoadUI, because RefreshUnit decides visibility from
             ' its item count and selects from its entries.
@@ -248,52 +248,52 @@ Public Class DiaZALVERIAQty
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn7.KeyPress
-        ' The key is appended before validation, so ProcessKeyPress sees the new length.
-        strData = strData & e.KeyChar
+        ' A digit key is appended before validation, so ProcessKeyPress sees the new length.
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn8.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn9.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn4.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn5.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn6.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn1.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn2.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn3.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub Btn0_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn0.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub BtnEnter_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles BtnEnter.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
     Private Sub BtnBack_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles BtnBack.KeyPress
-        strData = strData & e.KeyChar
+        If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
 #End Region
@@ -462,11 +462,11 @@ Public Class DiaZALVERIAQty
                         End If
                         ' Changing the unit deletes the line and adds it again with the typed
                         ' quantity and the unit number taken from the combo text (Val of "2-…" is
-                        ' 2). DeleteLine runs first, so if AddItem then fails, only the beep
-                        ' follows and the old line is not put back here.
+                        ' 2). DeleteLine runs first, so if AddItem then fails, the old line is
+                        ' added back with its previous quantity and unit before the beep.
                         If Val(CboUnit.Text) <> Val(mstrPrevUnit) Then  'Unit Was Change
                             If Not objSettings.objSelOrder.ObjLines.DeleteLine(objSettings.objSelOrder.ObjLines.objSelLine.strLineNum) Then frmParent.PlayBeep() : GoTo ENDProc
-                            If Not objSettings.objSelOrder.ObjLines.AddItem(objSettings.objSelOrder.ObjLines.objSelLine.strItem, strData, Val(CboUnit.Text)) Then frmParent.PlayBeep() : GoTo ENDProc
+                            If Not objSettings.objSelOrder.ObjLines.AddItem(objSettings.objSelOrder.ObjLines.objSelLine.strItem, strData, Val(CboUnit.Text)) Then objSettings.objSelOrder.ObjLines.AddItem(objSettings.objSelOrder.ObjLines.objSelLine.strItem, mstrPrevQty, Val(mstrPrevUnit)) : frmParent.PlayBeep() : GoTo ENDProc
                             frmParent.PlaySound("QtyUpdated")
                         Else 'Quantity was changed
                             ' This is a plain text comparison. Typing "05" over a previous "5"
