@@ -575,6 +575,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                     If intIndex >= 0 Then 'found customer
                         CboCustomer.SelectedIndex = intIndex
                     Else 'did not find customer
+                        CboCustomer.DataSource = Nothing
                         CboCustomer.Items.Clear()
                         Dim strCust As String = ""
                         strCust = objSettings.objCustomers.objSelCustomer.strCustomer
@@ -585,6 +586,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                         CboCustomer.SelectedIndex = 0                        'add single selected item
                     End If
                 Else 'add a default
+                    CboCustomer.DataSource = Nothing
                     CboCustomer.Items.Clear()
                     Dim strCust As String = "Not In File"
                     CboCustomer.Items.Add(strCust.PadRight(35, " "c) & ":" & strCustNum)
@@ -623,12 +625,13 @@ Partial Public Class FrmZALVERIAOrderEdit
 
     Private Sub BtnHeader_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnHeader.Click
         Try
-            Dim DiaNew As New DiaZALVERIAOrderHeader
+            Using DiaNew As New DiaZALVERIAOrderHeader
             DiaNew.BlnPlayAudio = ChkAudio.Checked
             ' The header dialog gets this form's grid object itself, so it works on the same lines
             ' shown here.
             DiaNew.DgLines = DgLines ' only set it once
             DiaNew.ShowDialog()
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
