@@ -109,7 +109,8 @@ Partial Public Class FrmZALVERIAOrderEdit
             LblTotCtns.Text = "Cartons: " & intCtns.ToString
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            StrMessage(mstrError, 1)
         End Try
     End Sub
 
@@ -130,7 +131,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                     'numeric
                 Case "0"c To "9"c
                     'check if text is to long
-                    If strText.Length > intMaxLength Then
+                    If strText.Length - TxtEnteredData.SelectionLength >= intMaxLength Then
                         PlayBeep()
                         e.Handled = True
                         StrMessage("UPC cannot be greater than " & intMaxLength.ToString & " numbers.", 0)
@@ -307,6 +308,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                     Try
                         LblLastOrdered.Text = mobjItem2.GetLastOrder(TxtCustNo.Text, TxtEnteredData.Text)
                     Catch ex As Exception
+                        LblLastOrdered.Text = ""
                     End Try
 
                     ' Units are loaded only after the item passes the ordering rules.
@@ -354,6 +356,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                     Try
                         LblLastOrdered.Text = mobjItem2.GetLastOrder(lblCustomer.Text, TxtEnteredData.Text)
                     Catch ex As Exception
+                        LblLastOrdered.Text = ""
                     End Try
                     'If the item is found, then have user enter the quantity
                     If Not CanItemBeOrdered(pstrMessage) Then
