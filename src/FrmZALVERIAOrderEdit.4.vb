@@ -26,10 +26,11 @@ Partial Public Class FrmZALVERIAOrderEdit
                     LblItemDescription.Text = mobjItem2.strItem.Trim
                     LblRtlPakDesc.Text = "Retail: " & mobjItem2.strRtlPak.Trim
                     ' If reading the last order fails, the error is swallowed so it never blocks
-                    ' the lookup, and the label keeps its previous text.
+                    ' the lookup, and the label is cleared.
                     Try
                         LblLastOrdered.Text = mobjItem2.GetLastOrder(lblCustomer.Text, TxtEnteredData.Text)
                     Catch ex As Exception
+                        LblLastOrdered.Text = ""
                     End Try
                     If mobjItem2.strStatus = "D" Or mobjItem2.strStatus = "I" Then
                         ' A substitute is offered only when its number parses above zero, so a
@@ -478,6 +479,9 @@ Partial Public Class FrmZALVERIAOrderEdit
                 ' A negative saved row falls back to the first row.
                 If mintSelItemRow < 0 Then
                     mintSelItemRow = 0
+                End If
+                If mintSelItemRow >= DgLines.Rows.Count Then
+                    mintSelItemRow = DgLines.Rows.Count - 1
                 End If
                 DgLines.CurrentCell = DgLines.Rows(mintSelItemRow).Cells("Item")
 
