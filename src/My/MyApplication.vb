@@ -3,8 +3,9 @@ Namespace My
 
         Private Sub MyApplication_UnhandledException(sender As Object, e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
             Try
-                ' Keeps the application running after an unhandled exception instead of letting
-                ' the framework shut it down.
+                ' Reports the unhandled exception and keeps the application running instead of
+                ' letting the framework shut it down.
+                MsgBox(e.Exception.ToString(), MsgBoxStyle.Critical)
                 e.ExitApplication = False
             Catch ex As Exception
                 MsgBox(ex.Message)
