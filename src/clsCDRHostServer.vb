@@ -237,6 +237,7 @@ Public Class clsCDRHostServer
             Else
                 '          --- device code hasn't been used yet - check if it exists on the Host (to be used by another machine)
                 If TestFTPDownload() Then
+                    System.IO.File.Delete(objSettings.strRCVDataPathFile)
                     mstrMessage = "This Device Code is not available. Select a different code and test again."
                     blnNoError = False
                 Else
@@ -350,7 +351,7 @@ Public Class clsCDRHostServer
         Dim strMessage As String = "Activated on "
         Try
             mstrMessage = ""
-            strMessage &= "on " & Now & vbCrLf
+            strMessage &= Now & vbCrLf
             strMessage &= ".....by " & System.Windows.Forms.Application.LocalUserAppDataPath & vbCrLf
 
             ' Errors while building these lines are swallowed, so the activation record is still
