@@ -294,10 +294,12 @@ Public Class ClsCDRLabelSheet
             ' constructor throw, which lands in the outer Catch.
             Dim intPgWidthPixels As Integer = SngPgWidth * 25
             Dim intPgHeightPixels As Integer = SngPgHeight * 25
-            Dim MyImage As New Bitmap(intPgWidthPixels, intPgHeightPixels)
-            Dim MyGraphics As Graphics = Graphics.FromImage(MyImage)
-            MyGraphics.FillRectangle(New SolidBrush(Color.White), X, Y, intPgWidthPixels, intPgHeightPixels)
-            Dim MyPen As Pen = New Pen(Color.Black, 1)
+            Using MyImage As New Bitmap(intPgWidthPixels, intPgHeightPixels)
+            Using MyGraphics As Graphics = Graphics.FromImage(MyImage)
+            Using MyBrush As New SolidBrush(Color.White)
+                MyGraphics.FillRectangle(MyBrush, X, Y, intPgWidthPixels, intPgHeightPixels)
+            End Using
+            Using MyPen As Pen = New Pen(Color.Black, 1)
             ' The margin edges stay fractional until assignment. With the default 0.25 inch
             ' margins, left is 6.25, stored as 6. Width is 212 - 6.25 - 6.25 = 199.5, stored
             ' as 200. Height is 275 - 12.5 = 262.5, stored as 262.
@@ -349,6 +351,9 @@ Public Class ClsCDRLabelSheet
             End Try
             MyGraphics.Dispose()
             MyImage.Dispose()
+            End Using
+            End Using
+            End Using
             ' Returns whichever path was actually written, plain or time-stamped.
             ShowPage = strPathFile
         Catch ex As Exception
@@ -369,6 +374,11 @@ Public Class ClsCDRLabelSheet
             strError = ex.Message
             Load = False
         End Try
+    End Function
+
+    Private Function XmlSingle(ByVal pstrValue As String) As Single
+        If pstrValue Is Nothing Then Return 0
+        Return System.Xml.XmlConvert.ToSingle(pstrValue)
     End Function
 
     ''' <summary>
@@ -402,18 +412,18 @@ Public Class ClsCDRLabelSheet
                 ' Elements(...).Value gives Nothing when the element is missing, and
                 ' converting Nothing yields 0 or False. Text that cannot be converted throws,
                 ' leaving the fields above this point already changed.
-                msngPgHeight = element.Elements("PgHeight").Value
-                msngPgWidth = element.Elements("PgWidth").Value
+                msngPgHeight = XmlSingle(element.Elements("PgHeight").Value)
+                msngPgWidth = XmlSingle(element.Elements("PgWidth").Value)
                 mintRows = element.Elements("Rows").Value
                 mintCols = element.Elements("Cols").Value
-                msngRowSpace = element.Elements("RowSpace").Value
-                msngColSpace = element.Elements("ColSpace").Value
-                msngLabHeight = element.Elements("LabHeight").Value
-                msngLabWidth = element.Elements("LabWidth").Value
-                msngMarTop = element.Elements("MarTop").Value
-                msngMarBottom = element.Elements("MarBottom").Value
-                msngMarLeft = element.Elements("MarLeft").Value
-                msngMarRight = element.Elements("MarRight").Value
+                msngRowSpace = XmlSingle(element.Elements("RowSpace").Value)
+                msngColSpace = XmlSingle(element.Elements("ColSpace").Value)
+                msngLabHeight = XmlSingle(element.Elements("LabHeight").Value)
+                msngLabWidth = XmlSingle(element.Elements("LabWidth").Value)
+                msngMarTop = XmlSingle(element.Elements("MarTop").Value)
+                msngMarBottom = XmlSingle(element.Elements("MarBottom").Value)
+                msngMarLeft = XmlSingle(element.Elements("MarLeft").Value)
+                msngMarRight = XmlSingle(element.Elements("MarRight").Value)
                 mblnPrintLabelMargin = element.Elements("PrintLabelMargin").Value
                 mblnPrintPageMargin = element.Elements("PrintPageMargin").Value
             Next
@@ -486,6 +496,7 @@ Public Class ClsCDRLabelSheet
     Public Function LoadSheetFromDB(ByVal pintSheetID As Integer) As Boolean
         LoadSheetFromDB = False
         Dim intRecordCount As Integer = 0
+        Dim blnRowError As Boolean = False
         Try
             Dim reader As System.Data.SQLite.SQLiteDataReader
             ' The using-block will dispose the connection object no matter what.
@@ -493,6 +504,7 @@ Public Class ClsCDRLabelSheet
                 ' Open the connection.
                 conn.Open()
                 Dim cmd As System.Data.SQLite.SQLiteCommand = conn.CreateCommand()
+                Try
                 ' Get sheet based on sheetid
                 Dim strSQL As String = "SELECT * FROM LabelSheets WHERE SheetID = @SheetID "
                 cmd.CommandText = strSQL
@@ -504,8 +516,8 @@ Public Class ClsCDRLabelSheet
                 Do While reader.Read()
                     ' Errors are caught per row so the loop continues. A row that fails
                     ' partway, for example on a DBNull in a numeric column, keeps the fields
-                    ' set before the failure and is still counted. True therefore only means
-                    ' one row matched, not that every field loaded.
+                    ' set before the failure and is still counted, but any such failure
+                    ' makes the result False.
                     Try
                         ' Counted before any field is read, so a row whose fields fail still
                         ' counts toward the single-match check.
@@ -529,12 +541,17 @@ Public Class ClsCDRLabelSheet
                         mblnPrintPageMargin = reader("ShowPageMargin")
                     Catch ex As Exception
                         strError = ex.Message
+                        blnRowError = True
                     End Try
                 Loop
+                Finally
+                    If reader IsNot Nothing Then reader.Close()
+                    cmd.Dispose()
+                End Try
                 cmd.Dispose()
                 cmd = Nothing
             End Using
-            If intRecordCount = 1 Then
+            If intRecordCount = 1 AndAlso Not blnRowError Then
                 LoadSheetFromDB = True
             Else
                 LoadSheetFromDB = False
@@ -789,7 +806,7 @@ Public Class ClsCDRLabelSheet
             msngLabWidth = 1 + 15 / 16
             msngMarTop = 0.375
             msngMarBottom = 0.75
-            msngMarLeft = 0.3755
+            msngMarLeft = 0.375
             msngMarRight = 0.375
             mblnPrintLabelMargin = False
             mblnPrintPageMargin = False
