@@ -352,7 +352,7 @@ Public Class clsDEPClasses
                                             drNewRow = dtProductHeadings.NewRow
                                             blnProdHeading = True
 
-                                        Case "BRAND"
+                                        Case "BR"
                                             intLength = Val(strBrandDTColumnLength(intColNum))
                                             drNewRow = dtBrands.NewRow
                                             blnBrand = True
@@ -554,6 +554,8 @@ Public Class clsDEPClasses
 
                 connSQLite.CommandText = strSQL
 
+                drReader = Nothing
+                Try
                 drReader = connSQLite.ExecuteReader
                 ' Columns are added only after the query runs, so a query error leaves the new
                 ' table with no columns.
@@ -570,6 +572,10 @@ Public Class clsDEPClasses
                     mdtCategories.Rows.Add(drNewRow)
                 End While
                 AddToLog(" Loaded: " & mdtCategories.Rows.Count)
+                Finally
+                    If drReader IsNot Nothing Then drReader.Close()
+                    connSQLite.Dispose()
+                End Try
                 connSQLite.Dispose()
                 connSQLite = Nothing
             End Using
@@ -664,6 +670,8 @@ Public Class clsDEPClasses
 
                 connSQLite.CommandText = strSQL
 
+                drReader = Nothing
+                Try
                 drReader = connSQLite.ExecuteReader
                 LoadSalesClassesColumns(strMultiColumns)
 
@@ -676,6 +684,10 @@ Public Class clsDEPClasses
                     mdtSalesClasses.Rows.Add(drNewRow)
                 End While
                 AddToLog(" Loaded: " & mdtSalesClasses.Rows.Count)
+                Finally
+                    If drReader IsNot Nothing Then drReader.Close()
+                    connSQLite.Dispose()
+                End Try
                 connSQLite.Dispose()
                 connSQLite = Nothing
             End Using
@@ -719,6 +731,8 @@ Public Class clsDEPClasses
                 connSQLite.CommandText = strSQL
                 connSQLite.Parameters.AddWithValue("@CatNum", If(pstrCatNum, ""))
 
+                drReader = Nothing
+                Try
                 drReader = connSQLite.ExecuteReader
                 LoadSalesClassesColumns(strMultiColumns)
 
@@ -732,6 +746,10 @@ Public Class clsDEPClasses
                 End While
                 AddToLog(" Loaded: " & mdtSalesClasses.Rows.Count)
                 Dim strResult As String = mdtSalesClasses.Rows.Count
+                Finally
+                    If drReader IsNot Nothing Then drReader.Close()
+                    connSQLite.Dispose()
+                End Try
                 connSQLite.Dispose()
                 connSQLite = Nothing
             End Using
@@ -824,6 +842,8 @@ Public Class clsDEPClasses
 
                 connSQLite.CommandText = strSQL
 
+                drReader = Nothing
+                Try
                 drReader = connSQLite.ExecuteReader
                 LoadProductClassesColumns(strMultiColumns)
 
@@ -836,6 +856,10 @@ Public Class clsDEPClasses
                     mdtProductClasses.Rows.Add(drNewRow)
                 End While
                 AddToLog(" Loaded: " & mdtProductClasses.Rows.Count)
+                Finally
+                    If drReader IsNot Nothing Then drReader.Close()
+                    connSQLite.Dispose()
+                End Try
                 connSQLite.Dispose()
                 connSQLite = Nothing
             End Using
@@ -927,6 +951,8 @@ Public Class clsDEPClasses
 
                 connSQLite.CommandText = strSQL
 
+                drReader = Nothing
+                Try
                 drReader = connSQLite.ExecuteReader
                 LoadBrandsColumns(strMultiColumns)
 
@@ -939,6 +965,10 @@ Public Class clsDEPClasses
                     mdtBrands.Rows.Add(drNewRow)
                 End While
                 AddToLog(" Loaded: " & mdtBrands.Rows.Count)
+                Finally
+                    If drReader IsNot Nothing Then drReader.Close()
+                    connSQLite.Dispose()
+                End Try
                 connSQLite.Dispose()
                 connSQLite = Nothing
             End Using
@@ -1030,6 +1060,8 @@ Public Class clsDEPClasses
 
                 connSQLite.CommandText = strSQL
 
+                drReader = Nothing
+                Try
                 drReader = connSQLite.ExecuteReader
                 LoadProductHeadingsColumns(strMultiColumns)
 
@@ -1042,6 +1074,10 @@ Public Class clsDEPClasses
                     mdtProductHeadings.Rows.Add(drNewRow)
                 End While
                 AddToLog(" Loaded: " & mdtProductHeadings.Rows.Count)
+                Finally
+                    If drReader IsNot Nothing Then drReader.Close()
+                    connSQLite.Dispose()
+                End Try
                 connSQLite.Dispose()
                 connSQLite = Nothing
             End Using
@@ -1135,6 +1171,8 @@ Public Class clsDEPClasses
 
                 connSQLite.CommandText = strSQL
 
+                drReader = Nothing
+                Try
                 drReader = connSQLite.ExecuteReader
                 LoadProductHeadings2Columns(strMultiColumns)
 
@@ -1147,6 +1185,10 @@ Public Class clsDEPClasses
                     mdtProductHeadings2.Rows.Add(drNewRow)
                 End While
                 AddToLog(" Loaded: " & mdtProductHeadings2.Rows.Count)
+                Finally
+                    If drReader IsNot Nothing Then drReader.Close()
+                    connSQLite.Dispose()
+                End Try
                 connSQLite.Dispose()
                 connSQLite = Nothing
             End Using
