@@ -264,7 +264,7 @@ Public Class clsDEPCustHistory
     ''' </summary>
     Private Function InternalLoadCustHistoryFromFile(ByVal pstrPathFile As String) As Boolean
         InternalLoadCustHistoryFromFile = False
-        Dim MyReader As Microsoft.VisualBasic.FileIO.TextFieldParser
+        Dim MyReader As Microsoft.VisualBasic.FileIO.TextFieldParser = Nothing
         Dim pstrCommand As String = ""
         Dim pstrHeaderCommand As String = ""
         Dim pblnHeaderVersion2 As Boolean = False
@@ -460,6 +460,7 @@ Public Class clsDEPCustHistory
             mstrError = ex.Message
             InternalLoadCustHistoryFromFile = False
             AddToLog("*** " & mstrError)
+            If MyReader IsNot Nothing Then MyReader.Dispose()
         End Try
 
 
@@ -504,7 +505,7 @@ Public Class clsDEPCustHistory
     ''' </summary>
     Private Function InternalLoadCustHistoryFromFile2(ByVal pstrPathFile As String) As Boolean
         InternalLoadCustHistoryFromFile2 = False
-        Dim MyReader As Microsoft.VisualBasic.FileIO.TextFieldParser
+        Dim MyReader As Microsoft.VisualBasic.FileIO.TextFieldParser = Nothing
         Dim pstrCommand As String = ""
         Dim pstrHeaderCommand As String = ""
         Dim pblnHeaderVersion2 As Boolean = False
@@ -658,6 +659,7 @@ Public Class clsDEPCustHistory
             mstrError = ex.Message
             InternalLoadCustHistoryFromFile2 = False
             AddToLog("*** " & mstrError)
+            If MyReader IsNot Nothing Then MyReader.Dispose()
         End Try
 
 
@@ -671,6 +673,7 @@ Public Class clsDEPCustHistory
     Public Function CreateCustHistIndexes() As Boolean
         Dim pstrCommand As String
 
+        Try
         Using con As New SQLiteConnection(objSettings.objDatabase.strConn)
             con.Open()
             Dim cmd As SQLiteCommand = con.CreateCommand
@@ -691,6 +694,11 @@ Public Class clsDEPCustHistory
             End Try
 
         End Using
+        Catch ex As Exception
+            mstrError = ex.Message
+            AddToLog(" *** : CreateCustHistIndexes " & mstrError)
+            Return False
+        End Try
 
         CreateCustHistIndexes = True
     End Function
@@ -719,6 +727,7 @@ Public Class clsDEPCustHistory
                     pstrInventoryFile &= " ***:   " & fil.Name & vbNewLine
                 End If
             Next
+            LoadAltCustHistoryFromFile = True
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -734,7 +743,7 @@ Public Class clsDEPCustHistory
     ''' </summary>
     Private Function InternalLoadAltCustHistoryFromFile(ByVal pstrPathFile As String) As Boolean
         InternalLoadAltCustHistoryFromFile = False
-        Dim MyReader As Microsoft.VisualBasic.FileIO.TextFieldParser
+        Dim MyReader As Microsoft.VisualBasic.FileIO.TextFieldParser = Nothing
         Dim pstrCommand As String = ""
         Dim pstrHeaderCommand As String = ""
         Dim pstrCustNum As String = ""
@@ -872,6 +881,7 @@ Public Class clsDEPCustHistory
             mstrError = ex.Message
             InternalLoadAltCustHistoryFromFile = False
             AddToLog("*** " & mstrError)
+            If MyReader IsNot Nothing Then MyReader.Dispose()
         End Try
 
     End Function
