@@ -51,7 +51,7 @@ Public Class clsDEPDeviceHistory
             mstrFilterBy = pstrFilterBy
             mintFilterBy2 = pintFilterBy2
             mstrFilterBy2 = pstrFilterBy2
-            LoadDataTable()
+            If Not LoadDataTable() Then Throw New Exception(mstrError)
             dtHistory = mdtHistory
         End Get
     End Property
@@ -231,7 +231,7 @@ Public Class clsDEPDeviceHistory
                     End If
 
                 Case Else
-                    strSQL = ""
+                    ' No second filter; the first one still applies.
 
             End Select
 
