@@ -30,15 +30,15 @@ Public Class clsDEPItemSearch
             ' up across calls.
             mblnSortDesc = pblnSortDesc
 
-            ' If loading fails, the reason is kept in mstrError and the table from the
-            ' previous load, or a new empty one, is returned.
-            LoadDataTable()
+            ' If loading fails, the reason is raised to the caller.
+            If Not LoadDataTable() Then Throw New Exception(mstrError)
 
             Return mdtHistory
         End Get
     End Property
     Private Function LoadDataTable() As Boolean
 
+        mstrError = ""
         Try
             ' RefreshDT reads objSettings.objItems.dt, so it runs only after FilterItems has
             ' asked objItems to load.
@@ -91,7 +91,7 @@ Public Class clsDEPItemSearch
             If objSettings.objItems.dt.Rows.Count = 0 Then
                 mdtHistory = New DataTable
             Else
-                mdtHistory = objSettings.objItems.dt
+                mdtHistory = objSettings.objItems.dt.Copy()
             End If
             Return True
         Catch ex As Exception
