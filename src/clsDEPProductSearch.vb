@@ -39,7 +39,7 @@ Public Class clsDEPProductSearch
             mstrFilterBy3 = pstrFilterBy3
             mstrSortBy = pstrSortBy
             mblnSortDesc = pblnSortDesc
-            LoadDataTable()
+            If Not LoadDataTable() Then Throw New Exception(mstrError)
             Return mdtHistory
         End Get
     End Property
@@ -180,9 +180,8 @@ Public Class clsDEPProductSearch
                     End If
             End Select
             If mstrFilterBy3.Trim.Length > 0 Then
-                If strWhere.Trim.Length > 0 Then
-                    strWhere &= " AND " & mstrFilterBy3
-                End If
+                If strWhere.Trim.Length > 0 Then strWhere &= " AND "
+                strWhere &= mstrFilterBy3
             End If
             If mblnSortDesc Then mstrSortBy &= " DESC "
             If Not objSettings.objItems.LoadItemsSave(strWhere, mstrSortBy) Then
