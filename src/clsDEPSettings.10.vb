@@ -572,7 +572,7 @@ Partial Public Class clsDEPSettings
                     System.IO.Directory.CreateDirectory(strPath)
                 End If
             Catch ex As Exception
-
+                Throw
             End Try
 
             'check if file exists
