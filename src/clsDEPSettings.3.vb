@@ -308,6 +308,7 @@ Partial Public Class clsDEPSettings
     ''' </summary>
     Public Function LoadModeCBO(ByRef pcbo As System.Windows.Forms.ComboBox) As Boolean
         Dim intIndex As Integer = 0
+        Dim strSavedMode As String = mintModeIndex
 
         Try
             mstrMessage = ""
@@ -315,11 +316,12 @@ Partial Public Class clsDEPSettings
 
             ' Load list
             For intIndex = 0 To 2
-                ' This goes through the property, so the loop leaves the current mode set to 2
-                ' (Corporate). Callers must set the mode again after loading the list.
+                ' This goes through the property, so the current mode is saved before the loop
+                ' and restored after it.
                 intModeIndex = intIndex '0 = Salesman Mode, 1 = Customer Mode, 2 = Corporate Mode
                 pcbo.Items.Add(strMode)
             Next
+            mintModeIndex = strSavedMode
 
             mstrMessage = "CBO loaded."
             Return True
