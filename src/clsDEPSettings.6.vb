@@ -197,7 +197,8 @@ Partial Public Class clsDEPSettings
     ''' <summary>
     ''' Reads the file line by line and passes each data line to the processor for the section it
     ''' sits under. Read errors are recorded in mstrError without changing the result. False comes
-    ''' from the outer handler, for example when the file cannot be opened.
+    ''' from a data line whose processing throws, or from the outer handler, for example when the
+    ''' file cannot be opened.
     ''' </summary>
     Private Function InternalLoadFromFile(ByVal pstrPathFile As String) As Boolean
 
@@ -262,9 +263,10 @@ Partial Public Class clsDEPSettings
                             End If
 
                         Catch ex As Exception
-                            ' The first line whose processing throws ends reading, and no error is
-                            ' recorded. Settings from earlier lines stay applied.
-                            Exit Do
+                            ' The first line whose processing throws ends reading, the error is
+                            ' recorded and False is returned. Settings from earlier lines stay applied.
+                            mstrError = "InternalLoadFromFile" & "-" & ex.Message
+                            Return False
                         End Try
 
                     Loop
