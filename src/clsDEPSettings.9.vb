@@ -386,7 +386,7 @@ Partial Public Class clsDEPSettings
             If Not LoadRegistryValue("CS3070PathFile", strTemp, mstrPathFileLoadCS3070, mstrError) Then Throw New Exception(mstrError)
             If strTemp <> "" Then mstrPathFileLoadCS3070 = strTemp
             If Not LoadRegistryValue("MultItemAdd", strTemp, mstrMultItemAdd, mstrError) Then Throw New Exception(mstrError)
-            If strTemp <> "" Then mstrMultItemAdd = "False"
+            If strTemp <> "" Then mstrMultItemAdd = strTemp
 
             mstrMessage = "Settings loaded."
             LoadCollectionDeviceSettings = True
