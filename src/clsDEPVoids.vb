@@ -187,7 +187,7 @@ Public Class clsDEPVoids
         'Purpose:   Load the Void DescenentItems data view for the selected Voids customer based on store 
         Dim returnValue As Boolean = False
         Dim strSQL As String = ""
-        Dim objcmd As System.Data.SQLite.SQLiteCommand
+        Dim objcmd As System.Data.SQLite.SQLiteCommand = Nothing
         Try
             ' Its result is not checked; if it failed, the Load below throws and LoadVoids returns
             ' False.
@@ -225,10 +225,11 @@ Public Class clsDEPVoids
                 objcmd.Parameters.AddWithValue("@Whse", objSettings.objSelOrder.StrWhse)
 
                 sqlDR = objcmd.ExecuteReader()
-
-                ' The table takes its columns from the reader, so the column aliases above become
-                ' the DataTable column names.
-                mdtVoids.Load(sqlDR)
+                Using sqlDR
+                    ' The table takes its columns from the reader, so the column aliases above become
+                    ' the DataTable column names.
+                    mdtVoids.Load(sqlDR)
+                End Using
 
                 AddToLog(" Loaded: " & mdtVoids.Rows.Count)
 
@@ -241,6 +242,8 @@ Public Class clsDEPVoids
             mstrError = ex.Message
             AddToLog(" *** : LoadVoids " & mstrError)
             returnValue = False
+        Finally
+            If objcmd IsNot Nothing Then objcmd.Dispose()
         End Try
 
         Return returnValue
