@@ -141,9 +141,8 @@ Public Class ClsPDFSharp
 
 
     ''' <summary>
-    ''' Creates a document with one page and its graphics, Arial 10, a black pen and a SeaShell
-    ''' brush. Text drawn before SetBrush uses SeaShell, because the black default in ObjBrush
-    ''' applies only when the field is Nothing. Errors are swallowed and may leave fields
+    ''' Creates a document with one page and its graphics, Arial 10, a black pen and a black
+    ''' brush. Errors are stored in mstrError and the log, and may leave fields
     ''' Nothing.
     ''' </summary>
     Public Sub New()
@@ -153,21 +152,21 @@ Public Class ClsPDFSharp
             If mobjPage Is Nothing Then mobjPage = mobjDoc.AddPage
             If mobjGraphics Is Nothing Then mobjGraphics = XGraphics.FromPdfPage(mobjPage)
             If mobjFont Is Nothing Then mobjFont = New XFont("Arial", 10)
-            If mobjBrush Is Nothing Then mobjBrush = XBrushes.SeaShell
+            If mobjBrush Is Nothing Then mobjBrush = XBrushes.Black
             If mobjPen Is Nothing Then mobjPen = XPens.Black
             If mobjTextFormat Is Nothing Then mobjTextFormat = New XTextFormatter(mobjGraphics)
             If mobjStringFormat Is Nothing Then mobjStringFormat = New XStringFormat
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            AddToLog(mstrError)
         End Try
     End Sub
 
     ''' <summary>
-    ''' After Reset, mobjPage and mobjGraphics are Nothing. Read ObjPage before ObjGraphics,
-    ''' because ObjGraphics builds from the mobjPage field. DrawLine, DrawRectangle,
-    ''' FillRectangle and DrawTextInRectangle use mobjGraphics directly and return False until
-    ''' ObjGraphics has been read. Font, pen, brush and text formatter are kept.
+    ''' After Reset, mobjPage and mobjGraphics are Nothing. ObjGraphics adds a page through
+    ''' ObjPage when needed, and DrawLine, DrawRectangle, FillRectangle and
+    ''' DrawTextInRectangle read ObjGraphics. Font, pen, brush and text formatter are kept.
     ''' </summary>
     Public Function Reset() As Boolean
         Try
@@ -204,8 +203,8 @@ Public Class ClsPDFSharp
     End Property
     Public Property ObjGraphics() As XGraphics
         Get
-            ' Builds from the mobjPage field, not ObjPage, so a page must already exist.
-            If mobjGraphics Is Nothing Then mobjGraphics = XGraphics.FromPdfPage(mobjPage)
+            ' Builds from ObjPage, so a page is added when none exists.
+            If mobjGraphics Is Nothing Then mobjGraphics = XGraphics.FromPdfPage(ObjPage)
             Return mobjGraphics
         End Get
         Set(ByVal value As XGraphics)
@@ -251,7 +250,7 @@ Public Class ClsPDFSharp
     Public Property ObjTextFormatter() As XTextFormatter
         Get
             ' The formatter is tied to whichever XGraphics exists when it is first created.
-            If mobjTextFormat Is Nothing Then mobjTextFormat = New XTextFormatter(mobjGraphics)
+            If mobjTextFormat Is Nothing Then mobjTextFormat = New XTextFormatter(ObjGraphics)
             Return mobjTextFormat
         End Get
         Set(value As XTextFormatter)
@@ -669,7 +668,7 @@ Public Class ClsPDFSharp
     Public Function DrawLine(ByVal px As Double, ByVal py As Double, ByVal px2 As Double, ByVal py2 As Double) As Boolean
 
         Try
-            mobjGraphics.DrawLine(mobjPen, px, py, px2, py2)
+            ObjGraphics.DrawLine(mobjPen, px, py, px2, py2)
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -683,7 +682,7 @@ Public Class ClsPDFSharp
             Dim lrect As New XRect(px, py, pw, ph)
             If mobjPen Is Nothing Then mobjPen = New XPen(XPens.Black)
             ' Outline only, with the current pen.
-            mobjGraphics.DrawRectangle(mobjPen, lrect)
+            ObjGraphics.DrawRectangle(mobjPen, lrect)
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -695,7 +694,7 @@ Public Class ClsPDFSharp
         Try
             Dim lrect As New XRect(px, py, pw, ph)
             ' Given a brush, DrawRectangle fills without an outline.
-            mobjGraphics.DrawRectangle(mobjBrush, lrect)
+            ObjGraphics.DrawRectangle(mobjBrush, lrect)
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -707,7 +706,7 @@ Public Class ClsPDFSharp
         Try
             Dim lrect As New XRect(px, py, pw, ph)
             ' The white fill hides whatever was drawn under the box before the text is added.
-            mobjGraphics.DrawRectangle(XBrushes.White, lrect)
+            ObjGraphics.DrawRectangle(XBrushes.White, lrect)
 
             ' mobjStringFormat is shared, so this alignment persists for DrawText and any
             ' caller using ObjStringFormat. "C" and "R" also align to the bottom; any other
@@ -724,7 +723,7 @@ Public Class ClsPDFSharp
                     mobjStringFormat.LineAlignment = XLineAlignment.Near
             End Select
 
-            mobjTextFormat.DrawString(pstrText, mobjFont, mobjBrush, lrect, mobjStringFormat)
+            ObjTextFormatter.DrawString(pstrText, mobjFont, mobjBrush, lrect, mobjStringFormat)
 
             Return True
         Catch ex As Exception
@@ -749,11 +748,13 @@ Public Class ClsPDFSharp
                     mobjStringFormat.LineAlignment = XLineAlignment.Near
             End Select
 
-            ' Draw errors are swallowed here, so True is returned even when nothing was drawn.
+            ' Draw errors are stored and logged here, and False is returned.
             Try
                 ObjGraphics.DrawString(pstrText, ObjFont, ObjBrush, lrect, ObjStringFormat)
             Catch ex As Exception
-
+                mstrError = ex.Message
+                AddToLog(mstrError)
+                Return False
             End Try
 
 
@@ -854,7 +855,7 @@ Public Class ClsPDFSharp
         End Try
     End Function
     ''' <summary>
-    ''' "N2" uses the current culture, e.g. 1234.5 gives "1,234.50" under en-US. With pintMaxLen
+    ''' "N" with pintDec decimals uses the current culture, e.g. 1234.5 with 2 gives "1,234.50" under en-US. With pintMaxLen
     ''' 10 the result is "1,234.50  ". A result longer than pintMaxLen returns "".
     ''' </summary>
     Public Function FormatFixedLenString(ByVal pdbl As Double, ByVal pintMaxLen As Integer, ByVal pintDec As Integer) As String
@@ -865,7 +866,7 @@ Public Class ClsPDFSharp
         Dim strTotals As String = ""
         Try
             'formatting
-            strTotals = pdbl.ToString("N2")
+            strTotals = pdbl.ToString("N" & pintDec)
 
             'What string size should we allow?
             '   This is the largest without alert or formatting change.
@@ -1064,14 +1065,14 @@ Public Class ClsPDFSharp
     End Property
     Public ReadOnly Property sngIndexCol1() As Single
         Get
-            ' Column 1 and its width return the stored integers without msngDPI. Columns 2 to
-            ' 5 and widths 2 to 4 are scaled, e.g. a column of 2 gives 144 points.
-            Return mintIndexCol1
+            ' Columns 1 to 5 and widths 1 to 4 are scaled by msngDPI, e.g. a column of 2
+            ' gives 144 points.
+            Return (mintIndexCol1 * msngDPI)
         End Get
     End Property
     Public ReadOnly Property sngIndexColWidth1() As Single
         Get
-            Return mintIndexCol2 - mintIndexCol1
+            Return (mintIndexCol2 - mintIndexCol1) * msngDPI
         End Get
     End Property
     Public ReadOnly Property sngIndexCol2() As Single
@@ -1144,13 +1145,14 @@ Public Class ClsPDFSharp
     '   The code below treats the label page as a grid with columns and rows. 
     '   We test by drawing a box around each cell in the grid.
     Public Function NewPage() As Boolean
-        ' mobjGraphics is cleared so the next ObjGraphics read binds to the new page. Methods
-        ' that use the field directly fail until then. mobjTextFormat is not cleared and keeps
-        ' the XGraphics it was created with.
+        ' mobjGraphics and mobjTextFormat are cleared so the next ObjGraphics and
+        ' ObjTextFormatter reads bind to the new page. Methods that use the fields directly
+        ' fail until then.
         Try
             mobjPage = Nothing
             mobjPage = ObjDoc.AddPage
             mobjGraphics = Nothing
+            mobjTextFormat = Nothing
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -1257,6 +1259,7 @@ Public Class ClsPDFSharp
             ' psngW and psngH are ignored. Offset and size come from the logo fields, so (100,
             ' 50) draws at (110, 140), 20 × 20.
             ObjGraphics.DrawImage(myImage, psngX + msngLogoX, psngY + msngLogoY, msngLogoW, msngLogoH)
+            myImage.Dispose()
             Return True
         Catch ex As Exception
             mstrError = "PrintGraphic: " & ex.Message
@@ -1267,6 +1270,7 @@ Public Class ClsPDFSharp
         Try
             Dim myImage As XImage = XImage.FromFile(pstrFile)
             ObjGraphics.DrawImage(myImage, psngX, psngY, psngW, psngH)
+            myImage.Dispose()
             Return True
         Catch ex As Exception
             mstrError = "PrintGraphicFromFileNew: " & ex.Message
@@ -1965,7 +1969,7 @@ Public Class ClsPDFSharp
 
                 '   Temporary printing X position:
                 Dim lsng As Single = lintX
-                ' A drawing failure is only stored in mstrError, and True is still returned.
+                ' A drawing failure is stored in mstrError, and False is returned.
                 Try
                     '   For each bit in the barcode:
                     For lintIdx = 1 To lstr.Length
@@ -1979,13 +1983,14 @@ Public Class ClsPDFSharp
 
                         ' Only a message is recorded. Drawing continues and the function still
                         ' returns True.
-                        If lsng > lintW Then
+                        If lsng > llngX2 Then
                             mstrError = "Barcode may not fit on the label"
                         End If
                     Next
 
                 Catch ex As Exception
                     mstrError = ex.Message
+                    Return False
                 End Try
                 Return True
 
