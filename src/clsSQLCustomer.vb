@@ -746,7 +746,7 @@ Public Class clsSQLCustomer
                             Try
                                 ' Any assignment that throws is skipped silently, leaving that
                                 ' cell empty, and the loop continues.
-                                dro(i + 1) = dr(i)
+                                dro(i) = dr(i)
                             Catch ex As Exception
                             End Try
                         Next
