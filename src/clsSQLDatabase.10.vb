@@ -33,6 +33,7 @@ Partial Public Class clsSQLDatabase
             Dim intLen As Integer = 0
             Dim strUPC As String = ""
             Dim strItemNum As String = ""
+            Dim blnCommitted As Boolean = False
 
 
             If pstrPathFile.ToUpper.IndexOf(".JS") > 0 Then
@@ -40,18 +41,18 @@ Partial Public Class clsSQLDatabase
                     Return True
                 Else
                     'try again as a *.DAT
-                    pstrPathFile = pstrPathFile.Replace(".JS", ".DAT")
+                    pstrPathFile = Path.ChangeExtension(pstrPathFile, ".DAT")
                 End If
             End If
 
             mintScanLines = 0
             mintProblemScanLines = 0
-            objTextFileIn = File.OpenText(pstrPathFile)
 
             Using objConnection As New SQLiteConnection(mstrConn)
                 objConnection.Open()
                 Dim objCmd As SQLiteCommand = objConnection.CreateCommand
                 Dim sqlTrans As SQLiteTransaction = objConnection.BeginTransaction()
+                objTextFileIn = File.OpenText(pstrPathFile)
 
                 Using (sqlTrans)
                     strSQL = "INSERT INTO SCANS (UPC, ItemNum, Unit, EffDt, SeqNo, Status) VALUES (':UPC',':IN',':UN',':ED',':SN',':ST'); "
@@ -77,7 +78,7 @@ Partial Public Class clsSQLDatabase
                                             Continue Do
                                         End If
                                     Catch objException As Exception
-                                        Exit Do
+                                        Continue Do
                                     End Try
                                   Else
                                     Try
@@ -126,6 +127,7 @@ Partial Public Class clsSQLDatabase
                         Loop
 
                         sqlTrans.Commit()
+                        blnCommitted = True
                     Catch exProcess As Exception
                         mstrError = exProcess.Message
                     End Try
@@ -144,7 +146,7 @@ Partial Public Class clsSQLDatabase
                 mstrError = ex.Message
             End Try
 
-            blnReturn = True
+            blnReturn = blnCommitted
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -525,6 +527,7 @@ Partial Public Class clsSQLDatabase
             Dim intLen As Integer = 0
             Dim strCustNum As String = ""
             Dim strCustName As String = ""
+            Dim blnCommitted As Boolean = False
 
             mintCustLines = 0
             mintProblemCustLines = 0
@@ -533,16 +536,15 @@ Partial Public Class clsSQLDatabase
                     Return True
                 Else
                     'try again as a *.DAT
-                    pstrPathFile = pstrPathFile.Replace(".JS", ".DAT")
+                    pstrPathFile = Path.ChangeExtension(pstrPathFile, ".DAT")
                 End If
             End If
-
-            objTextFileIn = File.OpenText(pstrPathFile)
 
             Using objConnection As New SQLiteConnection(mstrConn)
                 objConnection.Open()
                 Dim objCmd As SQLiteCommand = objConnection.CreateCommand
                 Dim sqlTrans As SQLiteTransaction = objConnection.BeginTransaction()
+                objTextFileIn = File.OpenText(pstrPathFile)
 
                 Using (sqlTrans)
                     strSQL = "INSERT INTO CUSTS (Num, Customer, Address, City, State, Branch, Slsrep, ARBalance, LastPayDate, LastPayAmt) VALUES (':CN',':CM',':CA',':CC',':CS',':CB',':SR',:ARB,':LPD',:LPA); "
@@ -639,6 +641,7 @@ Partial Public Class clsSQLDatabase
                         objCmd.CommandText = "Update Files Set Lines = " & mintCustLines.ToString & " where Filename = 'CUSTS.DAT'"
                         objCmd.ExecuteNonQuery()
                         sqlTrans.Commit()
+                        blnCommitted = True
                     Catch exProcess As Exception
                         mstrError = exProcess.Message
                     End Try
@@ -658,7 +661,7 @@ Partial Public Class clsSQLDatabase
             End Try
 
 
-            blnReturn = True
+            blnReturn = blnCommitted
 
         Catch ex As Exception
             mstrError = ex.Message
