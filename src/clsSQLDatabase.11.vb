@@ -475,6 +475,7 @@ Partial Public Class clsSQLDatabase
                     ' The limit is checked after Commit, so rows inserted before and after the
                     ' twentieth problem stay in Price, yet the method still returns False.
                     If mintProblemPriceLines > 20 Then
+                        objCSV.Dispose()
                         Throw New Exception("too many errors")
                     End If
 
@@ -739,6 +740,9 @@ Partial Public Class clsSQLDatabase
                         End If
 
                     Catch excp As Exception
+                        If excp.Message = "Database is not open" Then
+                            Throw
+                        End If
                         mintProblemHotListLines += 1
                         mstrProblemHotListLines += "*** " & textFields(0).ToString & "-" & textFields(1).ToString & " " & vbCrLf
 
@@ -746,6 +750,10 @@ Partial Public Class clsSQLDatabase
 
                 Catch excp As Exception
                     mstrError = excp.Message
+                    If mstrError = "Database is not open" Then
+                        objCSV.Dispose()
+                        Throw
+                    End If
 
                 End Try
             End While
