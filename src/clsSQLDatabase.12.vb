@@ -63,7 +63,7 @@ Partial Public Class clsSQLDatabase
         InternalLoadHotListFromFileSave = False
 
         Try
-            Dim objReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(pstrPathFile)
+            Using objReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(pstrPathFile)
             Dim strFieldData() As String
             Dim strSQL As String = ""
             Dim strSQLTemplate As String = ""
@@ -150,6 +150,7 @@ Partial Public Class clsSQLDatabase
             'finished
             'set return value
             InternalLoadHotListFromFileSave = True
+            End Using
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -172,7 +173,7 @@ Partial Public Class clsSQLDatabase
         InternalLoadHotListItemsFromFile = False
 
         Try
-            Dim objReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(pstrPathFile)
+            Using objReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(pstrPathFile)
             Dim strFieldData() As String
             Dim strSQL As String = ""
             Dim strSQLTemplate As String = ""
@@ -249,11 +250,11 @@ Partial Public Class clsSQLDatabase
                             End Try
 
                         End If
-                    Catch ex As Exception
+                    Catch ex As Exception When ex.Message <> "Database is not open"
                         mintProblemHotListItemLines += 1
                         mstrProblemHotListItemLines &= "*** " & strFieldData(0).ToString & "-" & strFieldData(7).ToString & " " & vbCrLf
                     End Try
-                Catch ex As Exception
+                Catch ex As Exception When ex.Message <> "Database is not open"
                     mstrError = ex.Message
                 End Try
             End While
@@ -264,6 +265,7 @@ Partial Public Class clsSQLDatabase
             'finished
             'set return value
             InternalLoadHotListItemsFromFile = True
+            End Using
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -283,7 +285,7 @@ Partial Public Class clsSQLDatabase
         InternalLoadHotListItemsFromFileSAVE = False
 
         Try
-            Dim objReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(pstrPathFile)
+            Using objReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(pstrPathFile)
             Dim strFieldData() As String
             Dim strSQL As String = ""
             Dim strSQLTemplate As String = ""
@@ -372,6 +374,7 @@ Partial Public Class clsSQLDatabase
             'finished
             'set return value
             InternalLoadHotListItemsFromFileSAVE = True
+            End Using
 
         Catch ex As Exception
             mstrError = ex.Message
@@ -504,6 +507,7 @@ Partial Public Class clsSQLDatabase
                 objData.Read()
                 mintVoidsLines = objData.Item(0)
                 AddToLog(" Voids Loaded: " & mintVoidsLines)
+                objData.Close()
 
                 objCmd.Dispose()
             End Using
@@ -542,7 +546,7 @@ Partial Public Class clsSQLDatabase
         InternalLoadVoidsFromFile = False
 
         Try
-            Dim objReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(pstrPathFile)
+            Using objReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(pstrPathFile)
             Dim strFieldData() As String
             Dim strSQL As String = ""
             Dim strSQLTemplate As String = ""
@@ -679,6 +683,7 @@ Partial Public Class clsSQLDatabase
             'finished
             'set return value
             InternalLoadVoidsFromFile = True
+            End Using
 
         Catch ex As Exception
             mstrError = ex.Message
