@@ -4,14 +4,14 @@ Imports System.Data.SQLite
 Partial Public Class clsSQLDatabase
 #Region "Files"
     ''' <summary>
-    ''' Returns the blnIsCurrent value reported by Files for this name. If the lookup throws, the
+    ''' Returns the inverse of the blnIsCurrent value reported by Files for this name. If the lookup throws, the
     ''' starting value True is returned.
     ''' </summary>
     Public Function IsFileOutOfDate(ByVal pstrFilename As String) As Boolean
         Dim blnResult As Boolean = True
         Try
 
-            blnResult = Files(pstrFilename).blnIsCurrent
+            blnResult = Not Files(pstrFilename).blnIsCurrent
 
         Catch ex As Exception
             mstrError = ex.Message
