@@ -205,6 +205,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         SQLtrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 SQLtrans.Dispose()
@@ -217,8 +218,8 @@ Partial Public Class clsSQLDatabase
             blnOK = True
 
         Catch ex As Exception
-            ' Reached when opening, committing, rolling back or disposing fails. Failed inserts
-            ' are handled by the inner handler instead.
+            ' Reached when opening, committing, rolling back or disposing fails, and when the
+            ' inner handler passes on a failed insert after its rollback.
             mstrError = ex.Message
             ' The method name in the log line tells the three layouts apart.
             AddToLog(" *** : AddRSLVersion2 " & mstrError)
@@ -410,6 +411,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         SQLtrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 SQLtrans.Dispose()
@@ -577,6 +579,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         SQLtrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 SQLtrans.Dispose()
