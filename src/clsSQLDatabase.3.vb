@@ -24,8 +24,8 @@ Partial Public Class clsSQLDatabase
         Dim intCtr As Integer = 0
 
         ' If opening the connection or starting the transaction fails, the outer handler logs it
-        ' and the result is False. If an insert fails, the inner handler rolls back and keeps the
-        ' message in mstrError.
+        ' and the result is False. If an insert fails, the inner handler rolls back and passes the
+        ' error on, so the outer handler logs it and the result is False.
         Try
             Using conn As New SQLiteConnection(mstrConn)
                 conn.Open()
@@ -175,6 +175,7 @@ Partial Public Class clsSQLDatabase
                     Catch myEx As Exception
                         mstrError = myEx.Message
                         tran.Rollback()
+                        Throw
                     End Try
                 End Using
 
@@ -365,6 +366,7 @@ Partial Public Class clsSQLDatabase
                     Catch myEx As Exception
                         mstrError = myEx.Message
                         tran.Rollback()
+                        Throw
                     End Try
                 End Using
 
@@ -537,6 +539,7 @@ Partial Public Class clsSQLDatabase
                     Catch myEx As Exception
                         mstrError = myEx.Message
                         tran.Rollback()
+                        Throw
                     End Try
                 End Using
 
