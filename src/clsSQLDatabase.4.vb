@@ -9,8 +9,8 @@ Partial Public Class clsSQLDatabase
     ''' <summary>
     ''' Adds the "RSL Version 8" layout for the given sheet: one LabelVersions row plus six
     ''' LabelVersionData rows, all in one transaction. Each call adds a new version row, because
-    ''' nothing checks for an existing one with the same name. It returns False only when an error
-    ''' escapes the transaction block, such as failing to open the connection.
+    ''' nothing checks for an existing one with the same name. It returns False when any error
+    ''' occurs, such as failing to open the connection or a failed insert.
     ''' </summary>
     Public Function AddRSLVersion8(ByVal pintSheetID As Integer, ByVal pintLabWidthPixels As Single) As Boolean
 
@@ -178,10 +178,10 @@ Partial Public Class clsSQLDatabase
 
                     Catch ex As Exception
                         ' The error is kept and the transaction rolled back, so no partial layout
-                        ' remains. The exception is not passed on, so nothing is logged for it
-                        ' here.
+                        ' remains. The exception is then passed on, so it is logged below.
                         mstrError = ex.Message
                         tr.Rollback()
+                        Throw
                     End Try
                 End Using
                 tr.Dispose()
@@ -194,8 +194,8 @@ Partial Public Class clsSQLDatabase
 
             blnReturn = True
         Catch ex As Exception
-            ' Only errors outside the transaction block reach here, such as a failed open or
-            ' rollback. They are logged with the method name and give False.
+            ' Errors from the open, the inserts or the rollback reach here. They are logged with
+            ' the method name and give False.
             mstrError = ex.Message
             AddToLog(" *** : AddRSLVersion8 " & mstrError)
             blnReturn = False
@@ -364,6 +364,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         tr.Rollback()
+                        Throw
                     End Try
                 End Using
                 tr.Dispose()
@@ -551,6 +552,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         tr.Rollback()
+                        Throw
                     End Try
                 End Using
                 tr.Dispose()
