@@ -126,7 +126,7 @@ Partial Public Class clsSQLDatabase
                         strSQL = strSQL.Replace(":Y", 25)
                         ' The width is derived so the field runs from X=105 to the label's right
                         ' edge. For example, a 190-pixel label gives W=85.
-                        strSQL = strSQL.Replace(":W", pintLabWidthPixels - 105)
+                        strSQL = strSQL.Replace(":W", (pintLabWidthPixels - 105).ToString(System.Globalization.CultureInfo.InvariantCulture))
                         strSQL = strSQL.Replace(":H", 9)
                         strSQL = strSQL.Replace(":A", "R")
                         cmdSQL.CommandText = strSQL
@@ -143,7 +143,7 @@ Partial Public Class clsSQLDatabase
                         strSQL = strSQL.Replace(":Y", 50)
                         ' Starting at X=5 with W = width - 5 makes the right edge land on the
                         ' label edge. For example, 190 gives W=185, ending at 190.
-                        strSQL = strSQL.Replace(":W", pintLabWidthPixels - 5)
+                        strSQL = strSQL.Replace(":W", (pintLabWidthPixels - 5).ToString(System.Globalization.CultureInfo.InvariantCulture))
                         strSQL = strSQL.Replace(":H", 9)
                         strSQL = strSQL.Replace(":A", "L")
                         cmdSQL.CommandText = strSQL
@@ -157,6 +157,7 @@ Partial Public Class clsSQLDatabase
                         ' Rollback also removes the LabelVersions row inserted above, so the
                         ' version ID read from it is never left without fields.
                         tran.Rollback()
+                        Throw
                     End Try
                 End Using
                 tran.Dispose()
@@ -348,6 +349,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         tran.Rollback()
+                        Throw
                     End Try
                 End Using
                 tran.Dispose()
@@ -539,6 +541,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         tran.Rollback()
+                        Throw
                     End Try
                 End Using
                 tran.Dispose()
