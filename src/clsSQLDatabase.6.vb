@@ -212,10 +212,11 @@ Partial Public Class clsSQLDatabase
                         tran.Commit()
 
                     Catch ex As Exception
-                        ' The exception is handled here, so it never reaches the outer Catch or
-                        ' AddToLog. Only mstrError records it.
+                        ' The work is rolled back here, then the exception is passed on to the
+                        ' outer Catch, which logs it and returns False.
                         mstrError = ex.Message
                         tran.Rollback()
+                        Throw
                     End Try
                 End Using
                 ' The command is disposed after the transaction's Using ends and before the
@@ -227,7 +228,7 @@ Partial Public Class clsSQLDatabase
             AddRSLRedRetailb = True
         Catch ex As Exception
             ' Reached by failures outside the transaction block, such as opening the connection
-            ' when mstrConn is empty.
+            ' when mstrConn is empty, and by failed inserts passed on from the inner Catch.
             mstrError = ex.Message
             AddToLog(" *** : AddRSLVersion1 " & mstrError)
             AddRSLRedRetailb = False
@@ -459,6 +460,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         tran.Rollback()
+                        Throw
                     End Try
                 End Using
                 cmd.Dispose()
@@ -644,6 +646,7 @@ Partial Public Class clsSQLDatabase
                     Catch ex As Exception
                         mstrError = ex.Message
                         tran.Rollback()
+                        Throw
                     End Try
                 End Using
                 cmd.Dispose()
