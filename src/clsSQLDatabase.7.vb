@@ -157,20 +157,20 @@ Partial Public Class clsSQLDatabase
                     Return True
                 Else
                     'JSON file not loaded - falls back to the DAT file (OLD METHOD)
-                    pstrPathFile = pstrPathFile.Replace(".JS", ".DAT")
+                    pstrPathFile = Path.ChangeExtension(pstrPathFile, ".DAT")
                 End If
             End If
 
             ' CATEGORIES
             blnOK = InternalLoadCatsFromFile(pstrPathFile)
             ' SUBCATEGORIES
-            blnOK = InternalLoadSCsFromFile(pstrPathFile)
+            blnOK = InternalLoadSCsFromFile(pstrPathFile) And blnOK
             ' PRODUCT CODES
-            blnOK = InternalLoadPCsFromFile(pstrPathFile)
+            blnOK = InternalLoadPCsFromFile(pstrPathFile) And blnOK
             ' BRANDS
-            blnOK = InternalLoadBRsFromFile(pstrPathFile)
+            blnOK = InternalLoadBRsFromFile(pstrPathFile) And blnOK
             ' PRICE HEADS
-            blnOK = InternalLoadPHsFromFile(pstrPathFile)
+            blnOK = InternalLoadPHsFromFile(pstrPathFile) And blnOK
 
             If blnOK Then
                 blnOK = CreateClassIndexes()
@@ -199,7 +199,7 @@ Partial Public Class clsSQLDatabase
         Dim strClassName As String = ""
         mintCatLines = 0
         mintProbCatLines = 0
-        Dim objReader As StreamReader
+        Dim objReader As StreamReader = Nothing
 
         Try
             FILE_NAME = pstrPathFile
@@ -267,6 +267,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnOK = False
             AddToLog("*** " & mstrError)
+            If objReader IsNot Nothing Then objReader.Close()
         End Try
 
         Return blnOK
@@ -398,7 +399,7 @@ Partial Public Class clsSQLDatabase
         Dim strIdentifier As String = ""
         Dim strClassNumber As String = ""
         Dim strClassName As String = ""
-        Dim objReader As StreamReader
+        Dim objReader As StreamReader = Nothing
         mintSCLines = 0
         mintProbSCLines = 0
 
@@ -466,6 +467,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnOK = False
             AddToLog("*** " & mstrError)
+            If objReader IsNot Nothing Then objReader.Close()
         End Try
 
         Return blnOK
@@ -485,7 +487,7 @@ Partial Public Class clsSQLDatabase
         Dim strClassName As String = ""
         mintPCLines = 0
         mintProbPCLines = 0
-        Dim objReader As StreamReader
+        Dim objReader As StreamReader = Nothing
 
         Try
             FILE_NAME = pstrPathFile
@@ -554,6 +556,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnOK = False
             AddToLog("*** " & mstrError)
+            If objReader IsNot Nothing Then objReader.Close()
         End Try
 
         Return blnOK
@@ -573,7 +576,7 @@ Partial Public Class clsSQLDatabase
         Dim strClassName As String = ""
         mintBRLines = 0
         mintProbBRLines = 0
-        Dim objReader As StreamReader
+        Dim objReader As StreamReader = Nothing
 
         Try
             FILE_NAME = pstrPathFile
@@ -592,7 +595,7 @@ Partial Public Class clsSQLDatabase
                 If strIdentifier = "BR" Then
 
                     strClassNumber = strLine.Substring(68, 10)
-                    strClassName = strLine.Substring(70, 26)
+                    strClassName = strLine.Substring(78, 26)
                     strClassName = strClassName.Replace(",", ".")
                     strClassName = strClassName.Replace("'", ".")
                     strSQL = strSQL.Replace(":T", strIdentifier)
@@ -642,6 +645,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnOK = False
             AddToLog("*** " & mstrError)
+            If objReader IsNot Nothing Then objReader.Close()
         End Try
 
         Return blnOK
@@ -661,7 +665,7 @@ Partial Public Class clsSQLDatabase
         Dim strClassName As String = ""
         mintPHLines = 0
         mintProbPHLines = 0
-        Dim objReader As StreamReader
+        Dim objReader As StreamReader = Nothing
 
         Try
             FILE_NAME = pstrPathFile
@@ -730,6 +734,7 @@ Partial Public Class clsSQLDatabase
             mstrError = ex.Message
             blnOK = False
             AddToLog("*** " & mstrError)
+            If objReader IsNot Nothing Then objReader.Close()
         End Try
 
         Return blnOK
