@@ -461,16 +461,17 @@ Partial Public Class clsSQLDatabase
             If bIsOk Then
                 Return True
             Else
-                ' Replace is case-sensitive and keeps the rest of the name, but the test above is
-                ' not case-sensitive. "ITEMS.JSON" becomes "ITEMS.DATON". "items.json" is left
-                ' unchanged and is then read as fixed-width text.
-                strPathFile = strPathFile.Replace(".JS", ".DAT")    'look for a dat file if cant load JSon file up
+                ' The extension is replaced whatever its case, so "ITEMS.JSON" and "items.json"
+                ' both become ".DAT" names.
+                strPathFile = Path.ChangeExtension(strPathFile, ".DAT")    'look for a dat file if cant load JSon file up
             End If
         End If
 
+        Dim objStreamReader As StreamReader = Nothing
+        Dim bCommitted As Boolean = False
+
         Try
 
-            Dim objStreamReader As StreamReader
             Dim strSql As String = ""
             Dim strSqlStart As String = ""
             Dim strLine As String = ""
@@ -689,6 +690,7 @@ Partial Public Class clsSQLDatabase
                         ' open". Disposing dbTrans then rolls back every insert made from this
                         ' file.
                         dbTrans.Commit()
+                        bCommitted = True
 
                     Catch ex As Exception
                         ' Errors here end the loop and only set mstrError; they are not logged.
@@ -713,12 +715,13 @@ Partial Public Class clsSQLDatabase
                 mstrError = ex.Message
             End Try
 
-            bIsOk = True
+            bIsOk = bCommitted
 
         Catch ex As Exception
             mstrError = ex.Message
             bIsOk = False
             AddToLog("*** " & mstrError)
+            If objStreamReader IsNot Nothing Then objStreamReader.Dispose()
         End Try
         Return bIsOk
 
