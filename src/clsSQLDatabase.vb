@@ -235,6 +235,7 @@ Partial Public Class clsSQLDatabase
                         ' this rolls everything back and therefore if this fails
                         ' there should be no effect on the values in the database at all...
                         objTrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 objTrans.Dispose()
@@ -451,6 +452,7 @@ Partial Public Class clsSQLDatabase
                         ' this rolls everything back and therefore if this fails
                         ' there should be no effect on the values in the database at all...
                         objTrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 objTrans.Dispose()
@@ -690,6 +692,7 @@ Partial Public Class clsSQLDatabase
                         ' this rolls everything back and therefore if this fails
                         ' there should be no effect on the values in the database at all...
                         objTrans.Rollback()
+                        Throw
                     End Try
                 End Using
                 objTrans.Dispose()
