@@ -1076,7 +1076,11 @@ Public Class clsSQLItem
                 AddToLog(" Loaded: " & mdt.Rows.Count)
                 ' With several matching rows only the first fills the fields; all of them stay in
                 ' dt.
-                InternalFill(mdt.Rows(0))
+                If Not InternalFill(mdt.Rows(0)) Then
+                    cm.Dispose()
+                    AddToLog(" *** : LoadItem " & mstrError)
+                    Return False
+                End If
 
                 cm.Dispose()
 
@@ -1583,13 +1587,13 @@ Public Class clsSQLItem
             End Select
 
 ' For lengths 6, 8 and 11, tstrBarcode was restored to the trimmed input. After a miss at length
-' 12, 13 or 14 it still holds the last form tried, and that value becomes the placeholder's item
-' number.
+' 12, 13 or 14 it still holds the last form tried; the placeholder's item number is the trimmed
+' input.
 ItemNotFound:
             ' The same "New Item" text is returned whether or not the placeholder is loaded.
             If objSettings.blnAddItemsNotInFile Then
                 'New item load
-                Call LoadNewItem(tstrBarcode)
+                Call LoadNewItem(tstrOriginalBarcode)
             End If
 
             tstrResults = "New Item-Case x"
