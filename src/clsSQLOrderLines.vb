@@ -1029,7 +1029,7 @@ Public Class clsSQLOrderLines
                 strResult = strResult.PadRight(13, " ")
             ElseIf strResult.Length = 13 Then
             Else
-                strResult = strResult.Substring(1, pintLen)
+                strResult = strResult.Substring(0, pintLen)
             End If
             Return strResult
         Catch ex As Exception
@@ -1134,7 +1134,7 @@ Public Class clsSQLOrderLines
                 If intIndex >= 0 Then
                     intDollars = Val(pstrValue.Substring(0, intIndex))
                     intLen = pstrValue.Length - 1 - intDollars.ToString.Length
-                    intCents = Val(pstrValue.Substring(intIndex + 1, intLen))
+                    intCents = Val(pstrValue.Substring(intIndex + 1, intLen).PadRight(2, "0"))
                 Else
                     If pstrValue.Length = 5 Then
                         intDollars = Val(pstrValue.Substring(0, 3))
@@ -1147,9 +1147,9 @@ Public Class clsSQLOrderLines
                         intCents = Val(pstrValue.Substring(3, pstrValue.Length))
                     End If
                 End If
-                ' Cents are padded on the right, so a single digit after the point counts as tens:
-                ' "1.5" gives cents "50".
-                strResult = intDollars.ToString.PadLeft(3, "0") & intCents.ToString.PadRight(2, "0")
+                ' Cents text is padded on the right before it is read, so a single digit after the
+                ' point counts as tens: "1.5" gives cents "50".
+                strResult = intDollars.ToString.PadLeft(3, "0") & intCents.ToString.PadLeft(2, "0")
             End If
             intValue = Val(strResult)
             ' A result shorter than pintLen is replaced with zeros and a message goes to strError.
