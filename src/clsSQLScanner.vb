@@ -131,7 +131,7 @@ Public Class clsSQLScanner
                 cmCommand = cnConnection.CreateCommand
                 strSelect = "Select * from Scanner S left Join orderlines L on (L.OrderID = " &
                     objSettings.objSelOrder.IntOrderID.ToString &
-                    " and L.ItemNum =S.ItemNum) Where I.Whse = :W "
+                    " and L.ItemNum =S.ItemNum) Left Join Items I on (I.ItemNum =S.ItemNum) Where I.Whse = :W "
                 If pstrFilter.Trim.Length > 0 Then
                     strSelect = strSelect & " and " & pstrFilter
                 End If
@@ -307,6 +307,7 @@ Public Class clsSQLScanner
                 Next
             Catch ex As Exception
                 mstrError = ex.Message
+                Return False
             End Try
             Return True
         Catch ex As Exception
@@ -338,12 +339,6 @@ Public Class clsSQLScanner
         ValidateItem = False
 
         Try
-            pstrBarcode = pstrBarcode.Trim
-            If pstrBarcode.Length = 0 Then
-                ValidateItem = False
-                Throw New Exception("Barcode invalid: length zero.")
-            End If
-
             If mobjItem IsNot Nothing Then
                 mobjItem.Cleanup()
                 mobjItem = Nothing
@@ -351,7 +346,14 @@ Public Class clsSQLScanner
 
             mobjItem = New clsSQLItem
 
+            pstrBarcode = pstrBarcode.Trim
+            If pstrBarcode.Length = 0 Then
+                ValidateItem = False
+                Throw New Exception("Barcode invalid: length zero.")
+            End If
+
             mobjItem.FindViaDACLogic(pstrBarcode, "None")
+            ValidateItem = Val(mobjItem.strItemNum) <> 0
 
         Catch ex As Exception
             mstrValidationMessage &= ex.Message & vbCrLf
@@ -639,7 +641,7 @@ Public Class clsSQLScanner
                                     intQTY -= 1
                                     blnUnit1 = False
                                 End If
-                                If strPrevItemNum.Trim > 0 And intQTY > 0 Then
+                                If Val(strPrevItemNum) > 0 And intQTY > 0 Then
                                     If Not objSettings.objSelOrder.ObjLines.AddItem(strPrevItemNum, intQTY, intSOUnit) Then
                                         Throw New Exception(objSettings.objSelOrder.ObjLines.strError)
                                     End If
@@ -647,7 +649,7 @@ Public Class clsSQLScanner
                             Case "U"
                                 Dim intUNIT As Integer
                                 intUNIT = CInt(Val(strBarcode.Substring(1, strBarcode.Trim.Length - 1)))
-                                If strPrevItemNum.Trim.Length > 0 And intUNIT > 0 Then
+                                If strPrevItemNum.Trim.Length > 0 And intUNIT > 0 And objItem IsNot Nothing Then
                                     Select Case intUNIT
                                         Case 1
                                             If objItem.strU1SS = "Y" Or objSettings.objSelOrder.IntType = 1 Then
@@ -729,6 +731,7 @@ Public Class clsSQLScanner
 
             Catch ex As Exception
                 mstrError = ex.Message
+                Return False
             End Try
             Return True
         Catch ex As Exception
