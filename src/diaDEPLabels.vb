@@ -225,7 +225,7 @@ Public Class diaDEPLabels
             End If
 
         Catch ex As Exception
-            Call AddToLog("Couldn't reload: " & mstrError)
+            Call AddToLog("Couldn't reload: " & ex.Message)
 
         End Try
     End Sub
@@ -493,7 +493,9 @@ Public Class diaDEPLabels
 
             ' Image.FromFile keeps the file open for as long as the image exists.
             imgRSL = Image.FromFile(mcls.ObjLabelVersions.ObjLabelVersion.ShowRetailLabel(mcls.ObjLabelVersions.ObjLabelSheet, mcls.ObjLabelVersions.DtVersionData, drRetailData))
+            Dim imgOld As System.Drawing.Image = Me.picVersion.Image
             Me.picVersion.Image = imgRSL
+            If imgOld IsNot Nothing Then imgOld.Dispose()
             Me.picVersion.Width = imgRSL.Width
             Me.picVersion.Height = imgRSL.Height
 
@@ -516,7 +518,9 @@ Public Class diaDEPLabels
 
             Dim imgRSL As System.Drawing.Image
             imgRSL = Image.FromFile(mcls.ObjLabelVersions.ObjLabelSheet.ShowPage)
+            Dim imgOld As System.Drawing.Image = Me.picSheet.Image
             Me.picSheet.Image = imgRSL
+            If imgOld IsNot Nothing Then imgOld.Dispose()
             Me.picSheet.Width = imgRSL.Width
             Me.picSheet.Height = imgRSL.Height
 
@@ -784,7 +788,7 @@ Public Class diaDEPLabels
             mcls.BlnExcludeRetail = Me.chkExcRetail.Checked
 
             If mcls.ExportToPDF() = False Then
-                mstrMessage += "Could not export.  " & mcls.StrError
+                mstrMessage = "Could not export.  " & mcls.StrError
                 Throw New Exception(mstrMessage)
             End If
 
@@ -841,6 +845,7 @@ Public Class diaDEPLabels
                 Throw New Exception("Item not found- nothing to print")
             End If
 
+            RemoveHandler PrintDocument1.PrintPage, AddressOf PrintDocument1_PrintPage
             AddHandler PrintDocument1.PrintPage, AddressOf PrintDocument1_PrintPage
             PrintDocument1.Print()
 
@@ -908,6 +913,7 @@ Public Class diaDEPLabels
         Dim dia As New diaZALVERIAZebra
         dia.ShowDialog()
         dia.Close()
+        dia.Dispose()
     End Sub
 
     Private Sub btnHelp_Click(sender As Object, e As EventArgs) Handles btnHelp.Click
@@ -937,6 +943,7 @@ Public Class diaDEPLabels
         Catch ex As Exception
             Me.Cursor = Cursors.Arrow
             mstrError = ex.Message
+            Me.lblMessage.Text = mstrError
 
         End Try
 
