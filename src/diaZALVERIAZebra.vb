@@ -14,7 +14,9 @@ Public Class diaZALVERIAZebra
 
     Private Sub diaZALVERIAZebra_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            LoadPrinters()
+            If Me.cboPrinterList.Items.Count = 0 Then
+                LoadPrinters()
+            End If
             LoadTemplates()
             Me.isLoading = False
 
@@ -43,6 +45,8 @@ Public Class diaZALVERIAZebra
 
         'showing the dialog will be a modal dialog and will block until closed
         Me.ShowDialog()
+        Me.selectedPrinter = Me.cboPrinterList.Text
+        Me.cancelled = (Me.selectedPrinter.Trim.Length = 0)
 
         'set the user's cancelled action.
         userCancelled = Me.cancelled
