@@ -492,12 +492,12 @@ Public Class frmDEP10keyLg
     End Sub
 
     ''' <summary>
-    ''' Toggles between the standard sell unit and single items. It is refused on the Item step,
-    ''' because there is no item yet to ask the parent about.
+    ''' Toggles between the standard sell unit and single items. It is refused on the Customer and
+    ''' Item steps, because there is no item yet to ask the parent about.
     ''' </summary>
     Private Function ProcessEach() As Boolean
         Try
-            If blnEnterItem Then
+            If blnEnterItem Or blnEnterCust Then
                 frmParent.PlayBeep()
 
                 Me.LblMessage.Text = "Enter a valid item number before selecting each."
@@ -726,6 +726,9 @@ Public Class frmDEP10keyLg
     ''' flow.
     ''' </summary>
     Private Sub TxtCust_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtCust.GotFocus
+        If strField <> "Cust" Then
+            strData = ""
+        End If
         strField = "Cust"
         Me.LoadUI()
     End Sub
