@@ -415,6 +415,7 @@ Public Class frmDEPCollection
                     For intCounter = 1 To mclsBarCodes.barCodes.Count
 
                         Dim strBarCode As String = mclsBarCodes.barCodes(intCounter).barcode
+                        If mobjItem Is Nothing Then mobjItem = New clsSQLItem
                         ' Codes starting with Q or U are not looked up. Their line shows whatever
                         ' item the last ValidateItem call left in mobjItem.
                         If strBarCode.Substring(0, 1) = "Q" Then
@@ -704,7 +705,7 @@ Public Class frmDEPCollection
                 If intPos1 >= 0 And intpos2 >= 0 Then
 
                     lbxCommMessages.Items.Add("")
-                    lbxCommMessages.Items.Add(strItem.Substring(intPos1, intpos2))
+                    lbxCommMessages.Items.Add(strItem.Substring(intPos1, intpos2 - intPos1))
 
                 Else
 
@@ -872,6 +873,7 @@ Public Class frmDEPCollection
             mobjItem = New clsSQLItem
 
             mobjItem.FindViaDACLogic(pstrBarcode, "None")
+            blnOK = (Val(mobjItem.strItemNum) <> 0)
         Catch exError As Exception
 
             mstrValidationMessage &= exError.Message & Chr(13) & Chr(10)
@@ -1182,7 +1184,7 @@ Public Class frmDEPCollection
 
         Try
 
-            strMessage("")
+            lblMessage.Text = ""
 
         Catch
             strMessage("")
@@ -1233,6 +1235,12 @@ Public Class frmDEPCollection
             strMessageBox(mstrError, 1)
 
         End Try
+
+    End Sub
+
+    Private Sub frmDEPCollection_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+
+        RemoveHandler SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
 
     End Sub
 
