@@ -66,7 +66,11 @@ Public Class frmDEPLineReason
             mstrCurReason = objSettings.objSelOrder.ObjLines.objSelLine.strCR
             mstrChgReason = ""
 
-            LoadUI()
+            If Not LoadUI() Then
+                btnSave.Enabled = False
+                cboReason.Enabled = False
+                strMessage(mstrError, 1)
+            End If
 
             ' This flag decides which parent is used for placement and for sounds, so that parent
             ' must not be Nothing.
@@ -94,6 +98,7 @@ Public Class frmDEPLineReason
             If Not objSettings.LoadReasonsCBO(cboReason) Then
                 If objSettings.blnWriteToLog Then strMessage("*** Error Loading- reasons", 1)
                 mstrError = "Could not reasons."
+                Return False
             End If
             ' Only an order whose IntType is 1 gets past this check.
             If mstrOrderType = "1" Then

@@ -223,10 +223,14 @@ Public Class OrderEntryV1Tests
     Public Sub CreditReasonsAreListedAndTheChosenOneIsSavedOnTheLine()
         Dim strOldReasons As String = objSettings.strReasons
         Dim astrListed() As String = Nothing
+        Dim blnOldAllowCR As Boolean = objSettings.blnAllowCR
         objSettings.strReasons = "D-Damaged,S-Short,E-Expired"
+        objSettings.blnAllowCR = True
         Try
             NewOrder(Sub(frm)
                          KeyIn(frm.txtCustNo, "1234")
+                         ' Reasons are changed only on a credit.
+                         frm.cboOrderType.SelectedIndex = frm.cboOrderType.FindString("1")
                          KeyIn(frm.txtItemNo, "654321")
                          KeyIn(frm.txtQty, "3")
                          TestEnv.WhenShown("frmDEPLineReason",
@@ -241,6 +245,7 @@ Public Class OrderEntryV1Tests
                      End Sub)
         Finally
             objSettings.strReasons = strOldReasons
+            objSettings.blnAllowCR = blnOldAllowCR
         End Try
 
         Assert.That(astrListed, [Is].EqualTo({"D-Damaged", "S-Short", "E-Expired"}))
