@@ -79,7 +79,7 @@ Partial Public Class frmDEPOrderEdit
             CboAudioMode.SelectedIndex = My.Settings.AudioMode
 
             ' Each lookup failure only records mstrError and loading continues. A later failure
-            ' overwrites the earlier message, and the outer catch swallows anything thrown.
+            ' overwrites the earlier message, and the outer catch reports anything thrown.
             If Not objSettings.LoadPrintFormatCBO(Me.cboPrintFormat, 0) Then
                 If objSettings.blnWriteToLog Then strMessageBox("*** Error Loading- Print Format", 1)
                 mstrError = "Could not load print formats."
@@ -134,7 +134,8 @@ Partial Public Class frmDEPOrderEdit
             End If
 
         Catch ex As Exception
-
+            mstrError = ex.Message
+            strMessageBox(mstrError, 1)
         End Try
     End Sub
 
