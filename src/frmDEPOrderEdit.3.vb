@@ -90,7 +90,7 @@ Partial Public Class frmDEPOrderEdit
             End If
 
             If mblnLoading = True Then
-                dtpShipDate.Value = CDate(objSettings.objSelOrder.StrShipDate)
+                dtpShipDate.Value = Date.ParseExact(objSettings.objSelOrder.StrShipDate.Trim, "MMddyy", Globalization.CultureInfo.InvariantCulture)
             Else
                 ' Six digits with no separators: two-digit month, two-digit day, two-digit year.
                 ' This must match the stored StrShipDate for the comparison below to detect "no
