@@ -87,6 +87,7 @@ Public Class frmDEPOrderView
             mstrError = ex.Message
             lblMessage.Text = mstrError
         End Try
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
     End Sub
 
     Private Function LoadUI() As Boolean
