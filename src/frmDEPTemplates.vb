@@ -134,7 +134,7 @@ Public Class frmDEPTemplates
 
         Try
             'Check for valid selection 
-            If mintSelOrderRow < 0 Then
+            If mintSelOrderRow < 0 Or mintSelOrderRow >= dgOrders.Rows.Count Then
                 mintSelOrderRow = dgOrders.Rows.Count - 1
             End If
 
@@ -768,6 +768,10 @@ Public Class frmDEPTemplates
             mstrError = ex.Message
             strMessageBox(mstrError, 1)
         End Try
+    End Sub
+
+    Private Sub frmDEPTemplates_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
     End Sub
 
     Private Sub DetectScreenRotation(ByVal sender As Object, ByVal e As EventArgs)
