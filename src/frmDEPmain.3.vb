@@ -85,7 +85,7 @@ Partial Public Class frmDEPmain
     ''' </summary>
     Private Sub ftp_OnPercentDone(sender As Object, args As PercentDoneEventArgs) Handles ftp.OnPercentDone
         Dim intPercent As Integer = args.PercentDone
-        Dim strDACDir As String = ""
+        Static strDACDir As String = ""
         Dim objFTP As Ftp2 = CType(sender, Ftp2)
 
         pbar.Value = intPercent
@@ -93,7 +93,7 @@ Partial Public Class frmDEPmain
             pbar.Visible = False
             lblInst.Text = "Download complete."
             lblPbar.Text = ""
-        ElseIf intPercent = 1 Then
+        ElseIf intPercent <= 1 OrElse Not pbar.Visible Then
             lblPbar.Visible = True
             lblInst.Text = "Download started..."
             strDACDir = objFTP.LastReply
@@ -161,7 +161,9 @@ Partial Public Class frmDEPmain
 
             Next intRow
 
-            LoadGrid()
+            If Not LoadGrid() Then
+                Throw New Exception(mstrError)
+            End If
 
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -187,7 +189,9 @@ Partial Public Class frmDEPmain
 
             Next intRow
 
-            LoadGrid()
+            If Not LoadGrid() Then
+                Throw New Exception(mstrError)
+            End If
 
         Catch ex As Exception
             MsgBox(ex.Message)
