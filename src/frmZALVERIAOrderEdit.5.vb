@@ -305,6 +305,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             StrMessage("Receive complete.", 0)
 
             RefreshGridNew()
+            UpdatePrices()
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -470,6 +471,7 @@ Partial Public Class FrmZALVERIAOrderEdit
         Dim objSQLScanner As clsSQLScanner
         Dim lngQtyTemp As Integer
         Dim blnAdd As Boolean
+        Dim blnItemScanned As Boolean
         Dim blnFound As Boolean
 
         Try
@@ -480,6 +482,7 @@ Partial Public Class FrmZALVERIAOrderEdit
             objSQLScanner = New clsSQLScanner
             lngQtyTemp = 0
             blnAdd = True
+            blnItemScanned = False
             'Will delete all the scans that are currently in the database table for this current order that match the intOrderID of this current order.
             objSQLScanner.DeleteScansForOrder(objSettings.objSelOrder.IntOrderID)
             With mclsBarCodes
@@ -492,7 +495,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                     Select Case strScanCode.Substring(0, 1)
                         Case "Q"
                             'If it is a Q this will update the quantity of the last item that was added and add it to the current order
-                            If objItem Is Nothing Then
+                            If Not blnItemScanned Then
                                 strInvalidItems += .barCodes(i).barcode & "  " & .barCodes(i).readableSymbology & "  SKIPPED no item has been scanned "
                             Else
                                 ' The rest of a quantity scan is read with Val, so "Q12" gives 12,
@@ -533,6 +536,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                             ' Arms the next Q scan to replace this item's quantity rather than
                             ' update it.
                             blnAdd = True
+                            blnItemScanned = True
                     End Select
                 Next
             End With
@@ -677,6 +681,8 @@ Partial Public Class FrmZALVERIAOrderEdit
             TxtEnteredData.Focus()
 
         Catch Ex As Exception
+            mstrError = Ex.Message
+            StrMessage(mstrError, 1)
         End Try
     End Sub
 
@@ -701,7 +707,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                     e.Handled = True
 
                 Case "0"c To "9"c
-                    If strNum.Length > intMaxLength Then
+                    If strNum.Length - TxtItemNum.SelectionLength >= intMaxLength Then
                         PlayBeep()
                         e.Handled = True
                         StrMessage(strFieldName & " cannot be greater than " & intMaxLength.ToString & " numbers.", 0)
