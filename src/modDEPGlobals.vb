@@ -728,7 +728,7 @@ Module modDEPGlobals
 
         'following cases verified against a catalog and a UPC code reference
         '7-1234=071234 000005
-        If Mid(pstrFullUPC, 2, 1) = "0" And Val(Mid(pstrFullUPC, 3, 4)) >= 1000 And Val(Mid(pstrFullUPC, 3, 4)) <= 7999 And Val(Mid(pstrFullUPC, 7, 4)) = 0 Then
+        If Mid(pstrFullUPC, 2, 1) = "0" And Val(Mid(pstrFullUPC, 3, 4)) >= 1000 And Val(Mid(pstrFullUPC, 3, 4)) <= 7999 And Val(Mid(pstrFullUPC, 7, 4)) = 0 And Mid(pstrFullUPC, 11, 1) > "4" Then
             Return Mid(pstrFullUPC, 2, 5) & Mid(pstrFullUPC, 11, 1)
         End If
         'ZRRRR0
@@ -811,6 +811,7 @@ Module modDEPGlobals
         Try
             Dim tstrBarcode = pstrBarcode
             Dim tobjItem As New clsDEPItem
+            Dim tblnFound As Boolean = False
             ' The caller's line is replaced before the lookup, so it comes back as a new empty
             ' line when nothing is found.
             pobjLine = New clsSQLOrderLine
@@ -819,13 +820,15 @@ Module modDEPGlobals
             If objSettings.blnMultipleWarehouse Then
                 If objSettings.objSelOrder.ObjLines.FindWhseItem(objSettings.strWarehouse(objSettings.inteSelWhse), tstrBarcode, pstrUnit) Then
                     pobjLine = objSettings.objSelOrder.ObjLines.objSelLine
+                    tblnFound = True
                 End If
             Else
                 If objSettings.objSelOrder.ObjLines.FindWhseItem(objSettings.strWarehouse(0), tstrBarcode, pstrUnit) Then
                     pobjLine = objSettings.objSelOrder.ObjLines.objSelLine
+                    tblnFound = True
                 End If
             End If
-            If tobjItem.strItemNum <> strNull Then
+            If tblnFound Then
                 Return True
             Else
                 mstrError = "Item not in items file"
