@@ -45,6 +45,7 @@ Module modShellAndWait
         Dim lngCommandStatus As Integer
         Dim blnContinue As Boolean
         Dim str As String
+        Dim outTask As System.Threading.Tasks.Task(Of String)
 
         tShellAndWait.dStart = Now
         tShellAndWait.bTerminated = False
@@ -82,6 +83,7 @@ Module modShellAndWait
                     .StartInfo.Arguments = tShellAndWait.sArguments
                 End If
                 .Start()
+                outTask = .StandardOutput.ReadToEndAsync()
                 blnContinue = True
                 Do While blnContinue
                     ' bTerminated is checked first on each pass, so it is only noticed between
@@ -98,10 +100,10 @@ Module modShellAndWait
                         .WaitForExit(lngCommandStatus)
                     End If
                 Loop
-                ' Output is read only after the wait loop ends.
-                str = .StandardOutput.ReadToEnd()
-                ' IndexOf > 0 means a match at the very start of the output does not count.
-                If str.ToUpper.IndexOf("UNABLE TO FIND FILE") > 0 Then
+                ' Output is read while the process runs and collected after the wait loop ends.
+                str = If(outTask.IsCompleted OrElse Not tShellAndWait.bTerminated, outTask.Result, "")
+                ' IndexOf >= 0 means a match anywhere in the output, including the very start, counts.
+                If str.ToUpper.IndexOf("UNABLE TO FIND FILE") >= 0 Then
                     ' Runs with "/c" have a hidden window, so the output goes to the log. Other
                     ' runs show it in a message box.
                     If Left(tShellAndWait.sArguments, 2) = "/c" Then
@@ -109,6 +111,7 @@ Module modShellAndWait
                     Else
                         MsgBox(str)
                     End If
+                    tShellAndWait.bShellAndWaitRunning = False
                     ShellAndWait = False
                 Else
                     tShellAndWait.bShellAndWaitRunning = False
@@ -120,7 +123,7 @@ Module modShellAndWait
     End Function
 
     ''' <summary>
-    ''' Asks the process to close by calling CloseMainWindow only, then marks it terminated and logs
+    ''' Asks the process to close by calling CloseMainWindow, kills it if it does not exit, then marks it terminated and logs
     ''' it. Returns True when nothing is running. On an exception it returns False.
     ''' </summary>
     Public Function ShellAndWaitTerminate(ByRef tShellAndWait As udtShellAndWait) As Boolean
@@ -129,7 +132,9 @@ Module modShellAndWait
 
         Try
             If tShellAndWait.bShellAndWaitRunning Then
-                tShellAndWait.tProcess.pProcess.CloseMainWindow()
+                If Not tShellAndWait.tProcess.pProcess.CloseMainWindow() OrElse Not tShellAndWait.tProcess.pProcess.WaitForExit(mclMillisecondsDefault) Then
+                    tShellAndWait.tProcess.pProcess.Kill()
+                End If
                 tShellAndWait.bTerminated = True
                 tShellAndWait.dTerminated = Now
                 Call WriteLogFileTerminated(tShellAndWait)
