@@ -83,14 +83,14 @@ Module modTextFile
                         barcode.dateTime = Now
                         pbarcodes.barCodes.Add(barcode)
                     Catch ex As Exception
-                        ' Any row error stops reading. Rows already added are kept and the load
-                        ' still returns True.
-                        Exit While
+                        ' A row that fails is skipped and reading goes on with the next row.
+                        Continue While
                     End Try
 
                 End While
             Catch ex As Exception
                 mstrError = ex.Message
+                Return False
             Finally
                 myFile.Close()
                 myFile.Dispose()
@@ -148,7 +148,7 @@ Module modTextFile
                         End If
 
                         ' Only the first two comma fields are used and quotes are not stripped. A
-                        ' row without a comma throws and ends the load.
+                        ' row without a comma throws and is skipped.
                         pstrBarCode = pstrRow.Split(",")(0)
                         pstrMSRNo = pstrRow.Split(",")(1)
                         Dim barcode As clsCDRBarCode
@@ -166,12 +166,13 @@ Module modTextFile
                         barcode.dateTime = Now
                         pbarcodes.barCodes.Add(barcode)
                     Catch ex As Exception
-                        Exit While
+                        Continue While
                     End Try
 
                 End While
             Catch ex As Exception
                 mstrError = ex.Message
+                Return False
             Finally
                 myFile.Close()
                 myFile.Dispose()
