@@ -28,7 +28,9 @@ Module modZipping
             zip.AppendFromDir = pstrZipDir
             ' success is always True at this point, so True is what gets passed as the second
             ' argument.
-            zip.AppendFiles(pstrZipPattern, success)
+            If zip.AppendFiles(pstrZipPattern, success) <> True Then
+                Throw New Exception(zip.LastErrorText)
+            End If
 
             If zip.WriteZipAndClose() <> True Then
                 Throw New Exception(zip.LastErrorText)
