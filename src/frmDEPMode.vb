@@ -828,6 +828,9 @@ Public Class frmDEPMode
         End Try
     End Sub
 
+    Private Sub frmDEPMode_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
+    End Sub
     Private Sub DetectScreenRotation(sender As Object, e As EventArgs)
         Try
             Me.strMessage("Screen Rotation Detected: " & gobjSettings.Orientation())

@@ -1112,6 +1112,9 @@ Public Class frmDEPPassthrough
             strMessageBox(mstrError, 1)
         End Try
     End Sub
+    Private Sub frmDEPPassthrough_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler Microsoft.Win32.SystemEvents.DisplaySettingsChanged, AddressOf DetectScreenRotation
+    End Sub
     Private Sub DetectScreenRotation(ByVal sender As Object, ByVal e As EventArgs)
         Try
 
