@@ -116,10 +116,11 @@ Public Class HostTests
     <Test>
     Public Sub UpdateUPCsLoadsScans()
         TestEnv.Sql("delete from SCANS")
-        PutOnHost("OUT", "SCANS.DAT", Rec("15,6,1,8,3,1", "012345678905", "100200", "1", "20240101", "001", "A"))
+        ' A short line is skipped and the records after it still load.
+        PutOnHost("OUT", "SCANS.DAT", "SHORT", Rec("15,6,1,8,3,1", "012345678905", "100200", "1", "20240101", "001", "A"))
         Using frm As frmDEPmain = Click("btnScanUpdate")
             Assert.That(Column("select trim(UPC) || '/' || ItemNum || '/' || Unit from SCANS"), [Is].EqualTo({"012345678905/100200/1"}))
-            Assert.That(frm.lblScanCnt.Text, [Is].EqualTo("1"))
+            Assert.That(frm.lblScanCnt.Text, [Is].EqualTo("2"), "lines in the file")
         End Using
     End Sub
 

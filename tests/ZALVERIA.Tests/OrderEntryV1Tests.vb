@@ -252,6 +252,26 @@ Public Class OrderEntryV1Tests
         Assert.That(TestEnv.Query("select CR from ORDERLINES").Rows(0)(0), [Is].EqualTo("S"))
     End Sub
 
+    ''' <summary>
+    ''' An unknown UPC added as a new item keeps the scanned number, and a UPC is zero-suppressed
+    ''' only into a form that expands back to the same UPC.
+    ''' </summary>
+    <Test>
+    Public Sub UnknownUpcKeepsItsNumberAndZeroSuppressionRoundTrips()
+        Dim blnOldAdd As Boolean = objSettings.blnAddItemsNotInFile
+        objSettings.blnAddItemsNotInFile = True
+        TestEnv.Sql("delete from ITEMS")
+        TestEnv.Sql("delete from SCANS")
+        Try
+            Dim objItem As New clsSQLItem
+            objItem.FindViaDACLogic("012345678905")
+            Assert.That(objItem.strItemNum, [Is].EqualTo("012345678905"))
+        Finally
+            objSettings.blnAddItemsNotInFile = blnOldAdd
+        End Try
+        Assert.That(ZeroSuppressUPC("00123000004"), [Is].EqualTo("012344"))
+    End Sub
+
     ''' <summary>Device history: the customer's sent order shows its quantity under its entry date.</summary>
     <Test>
     Public Sub DeviceHistoryShowsTheSentQuantityUnderItsDate()
@@ -286,7 +306,8 @@ Public Class OrderEntryV1Tests
         Dim strShown As String = ""
         Dim strSecond As String = ""
         Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(strFile)))
-        File.WriteAllLines(strFile, {"012345678905,3", "099999999991,5"})
+        ' The row without a comma is skipped and the row after it is still read.
+        File.WriteAllLines(strFile, {"012345678905,3", "BADROW", "099999999991,5"})
         objSettings.intScanType = ScanType.CSVFile
         Try
             NewOrder(Sub(frm)

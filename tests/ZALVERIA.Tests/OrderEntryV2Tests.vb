@@ -206,7 +206,8 @@ Public Class OrderEntryV2Tests
         LoadData()
         Dim strFile As String = objSettings.strPathFileLoadText
         Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(strFile)))
-        File.WriteAllText(strFile, "100001" & vbTab & "4" & vbCrLf & UPC & vbTab & "2" & vbCrLf & "099999999991" & vbTab & "5" & vbCrLf)
+        ' The row that cannot be read is skipped and the rows after it still count.
+        File.WriteAllText(strFile, "100001" & vbTab & "4" & vbCrLf & "BADROW" & vbCrLf & UPC & vbTab & "2" & vbCrLf & "099999999991" & vbTab & "5" & vbCrLf)
         Dim intPrevType As Integer = objSettings.intScanType
         Dim strShown As String = ""
         objSettings.intScanType = ScanType.TextFile
@@ -305,6 +306,18 @@ Public Class OrderEntryV2Tests
                      Assert.That(frm.LblMessage.Text, Does.Contain("couldn't load customer"))
                  End Sub)
         Assert.That(TestEnv.Query("select * from ORDERS").Rows.Count, [Is].EqualTo(0))
+    End Sub
+
+    ''' <summary>A customer on file but not in the list (another salesman's, no prices) still starts an order.</summary>
+    <Test>
+    Public Sub CustomerMissingFromTheListStillStartsAnOrder()
+        LoadData()
+        TestEnv.Sql("insert into CUSTS (Num, Customer, Branch, Slsrep) values ('001002', 'Hill Market', '1', 'ZZ')")
+        NewOrder(Sub(frm)
+                     TypeCustomer(frm, "1002")
+                     Assert.That(frm.grpItemEntry.Enabled, [Is].True, frm.LblMessage.Text)
+                     Assert.That(frm.CboCustomer.Text, Does.Contain("Hill Market"))
+                 End Sub)
     End Sub
 
     <Test>
