@@ -1,7 +1,7 @@
 Imports System.IO.Compression
 
 ''' <summary>
-''' The host server exchange (issue 3) against the local FTP server: the main window's update
+''' The host server exchange against the local FTP server: the main window's update
 ''' buttons load the files put in the host's OUT folder, the DO reports come from DACOFF, orders
 ''' go to IN, and the device file in DEVICES answers the connection and activation checks.
 ''' </summary>
