@@ -1,4 +1,3 @@
-Imports Opticon.Csp2.NET.Barcode
 
 Public Class ClsPDFRetailLabels
     Inherits ClsPDFSharp

@@ -1,6 +1,3 @@
-Imports ChilkatDotNet4
-Imports ZALVERIA.CherryIO
-Imports ZALVERIA.clsItem
 
 Partial Public Class FrmZALVERIAOrderEdit
     Inherits System.Windows.Forms.Form

@@ -1,7 +1,6 @@
 Imports System.Drawing.Printing
 Imports Opticon
 Imports System.IO
-Imports ChilkatNet = Chilkat
 Imports System.Net.Mail
 
 Partial Public Class FrmZALVERIAOrderEdit

@@ -1,5 +1,4 @@
 Imports ZALVERIA.modDEPGlobals
-Imports ZALVERIA.clsZALVERIAUtilities
 Imports System.Xml.Linq
 Imports System.IO
 

@@ -1,5 +1,4 @@
 Imports Microsoft.Win32
-Imports Opticon.csp2.net
 Imports System.IO.Ports
 
 Partial Public Class clsDEPSettings

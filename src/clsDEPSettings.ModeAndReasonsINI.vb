@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Data.SqlTypes
 Imports System.Security.Cryptography
-Imports ChilkatDotNet4
 
 Partial Public Class clsDEPSettings
     ''' <summary>

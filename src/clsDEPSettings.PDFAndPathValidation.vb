@@ -1,7 +1,6 @@
 Imports System
 Imports System.IO
 Imports System.Data.SQLite
-Imports Opticon.Csp2.net
 Imports Newtonsoft.Json
 Imports System.Math
 Imports PdfSharp

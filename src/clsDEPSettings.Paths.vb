@@ -1,5 +1,4 @@
 Imports System.Data.SQLite
-Imports ChilkatDotNet4
 Imports Newtonsoft.Json
 
 Partial Public Class clsDEPSettings

@@ -2,7 +2,6 @@ Imports System
 Imports System.IO
 Imports System.Data
 Imports System.Data.SQLite
-Imports Opticon.Csp2.net
 
 Public Class clsDEPUpcs
 

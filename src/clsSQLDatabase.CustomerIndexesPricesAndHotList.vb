@@ -3,7 +3,6 @@ Imports System.Data.SQLite
 Imports System.Data.Common
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
-Imports Opticon.Csp2.Net
 
 Partial Public Class clsSQLDatabase
 

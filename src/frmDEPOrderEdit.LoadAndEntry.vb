@@ -1,4 +1,3 @@
-Imports ZALVERIA.modApplication
 Imports Newtonsoft.Json
 
 Partial Public Class frmDEPOrderEdit

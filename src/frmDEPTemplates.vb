@@ -1,6 +1,5 @@
 Option Explicit On
 
-Imports CDRTablet
 
 Public Class frmDEPTemplates
     Private mblnCopy As Boolean = False

@@ -1,9 +1,6 @@
 Imports System.Threading
 Imports System.Drawing.Printing
 
-Imports pelritix.IO
-Imports pelritix.clsFunctions
-Imports pelritix.GlobalData
 
 Imports Chilkat
 
