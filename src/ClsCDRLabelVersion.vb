@@ -920,8 +920,8 @@ Public Class ClsCDRLabelVersion
 			'value are drawn from the highest bit down, a bar for each bit that is set.
 
 
-			Dim strBCKey As String = "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ-. $/+%*"
-			Dim strLibreBaskerFont As String = "4191459566472786097041902596264733841710595784729059950476626106644590602984801043246599624767444602600464775861090446866032248034439186013047842447705803036526582823575858090365863556658042365383495434978353624150635770"
+			Dim strCode39Chars As String = "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ-. $/+%*"
+			Dim strCode39Patterns As String = "4191459566472786097041902596264733841710595784729059950476626106644590602984801043246599624767444602600464775861090446866032248034439186013047842447705803036526582823575858090365863556658042365383495434978353624150635770"
 
 			'Create the code in code 39
 			Dim pstrBarcodeNumber As String = pstrBC.Trim
@@ -929,7 +929,7 @@ Public Class ClsCDRLabelVersion
 			'Figure out if all chars are in code 39
 			Dim intCharPosition As Integer = 0
 			For intCharPosition = 1 To pstrBarcodeNumber.Length
-				If InStr(1, strBCKey, Mid(pstrBarcodeNumber, intCharPosition, 1)) = 0 Then
+				If InStr(1, strCode39Chars, Mid(pstrBarcodeNumber, intCharPosition, 1)) = 0 Then
 					mstrError = "Invalid character in barcode: " & Mid(pstrBarcodeNumber, intCharPosition, 1)
 					Return False
 				End If
@@ -952,7 +952,7 @@ Public Class ClsCDRLabelVersion
 			Dim sngX As Single = intLeft
 
 
-			Dim intLibreValue As Integer
+			Dim intBarPattern As Integer
 			Dim intBitLoop As Short
 
 			Try
@@ -962,15 +962,15 @@ Public Class ClsCDRLabelVersion
 					' True.
 					Try
 						' Each character's value is the 5 digits starting at (its 0-based
-						' index in strBCKey)*5+1 of the table.
-						intLibreValue = Val(Mid(strLibreBaskerFont, ((InStr(1, strBCKey, Mid(pstrBarcodeNumber, intCharPosition, 1))) - 1) * 5 + 1, 5))
-						intLibreValue = IIf(intLibreValue = 0, 36538, intLibreValue)
+						' index in strCode39Chars)*5+1 of the table.
+						intBarPattern = Val(Mid(strCode39Patterns, ((InStr(1, strCode39Chars, Mid(pstrBarcodeNumber, intCharPosition, 1))) - 1) * 5 + 1, 5))
+						intBarPattern = IIf(intBarPattern = 0, 36538, intBarPattern)
 						'Iterate through each of the bar coding bits
 						For intBitLoop = 15 To 0 Step -1
 							'IF 2 to the power of the bit loop is less then
-							If intLibreValue >= (2 ^ intBitLoop) Then
+							If intBarPattern >= (2 ^ intBitLoop) Then
 								g.DrawLine(pnBlack, sngX, intTop, sngX, intBottom)
-								intLibreValue -= 2 ^ intBitLoop
+								intBarPattern -= 2 ^ intBitLoop
 							End If
 							sngX += 1
 						Next intBitLoop
@@ -1135,13 +1135,13 @@ Public Class ClsCDRLabelVersion
 
 			'Determine digitcode
 			Dim strKey As String = ""
-			Dim sngBottomValue As Integer = 0
+			Dim intBarBottom As Integer = 0
 			Dim intBarPos As Short = 0
 			Dim strNextChar As String = ""
-			' strCodeBarWidth is the full image height, used for guards and the first and last
-			' digits. strCodeBarHeight is 5 pixels shorter and used for the other digit bars.
-			Dim strCodeBarWidth As Integer = intHeight
-			Dim strCodeBarHeight As Integer = intHeight - intBottomLine
+			' intTallBarHeight is the full image height, used for guards and the first and last
+			' digits. intShortBarHeight is 5 pixels shorter and used for the other digit bars.
+			Dim intTallBarHeight As Integer = intHeight
+			Dim intShortBarHeight As Integer = intHeight - intBottomLine
 
 			'Show a longer line to the left to start the barcode symbol
 			intLeft += sngWideBar  'Beginning Whitespace, same width as Bar
@@ -1149,7 +1149,7 @@ Public Class ClsCDRLabelVersion
 			'Display the leading Guards, longer line
 			For intPos = 1 To strFirstGuard.Length
 				If Mid(strFirstGuard, intPos, 1) = "1" Then
-					g.DrawLine(pnBlack, intLeft, intTop, intLeft, intTop + strCodeBarWidth)
+					g.DrawLine(pnBlack, intLeft, intTop, intLeft, intTop + intTallBarHeight)
 				End If
 				intLeft += sngNarrowBar
 			Next intPos
@@ -1157,15 +1157,15 @@ Public Class ClsCDRLabelVersion
 			For intPos = 1 To 6
 				strNextChar = Mid(strCodeBar, intPos, 1)
 				strKey = Mid(strNumberCodes, (InStr(1, strLetters, strNextChar) - 1) * 7 + 1, 7)
-				sngBottomValue = intTop + strCodeBarHeight
+				intBarBottom = intTop + intShortBarHeight
 				'The first digit gets a longer line
 				If intPos = 1 Then
-					sngBottomValue = intTop + strCodeBarWidth
+					intBarBottom = intTop + intTallBarHeight
 				End If
 				'Iterate through the digits and display lines for the one digits.
 				For intBarPos = 1 To 7
 					If Mid(strKey, intBarPos, 1) = "1" Then
-						g.DrawLine(pnBlack, intLeft, intTop, intLeft, sngBottomValue)
+						g.DrawLine(pnBlack, intLeft, intTop, intLeft, intBarBottom)
 					End If
 					intLeft += sngNarrowBar
 				Next intBarPos
@@ -1174,24 +1174,24 @@ Public Class ClsCDRLabelVersion
 			'Display the center guards, longer line
 			For intPos = 1 To strSecondGuard.Length
 				If Mid(strSecondGuard, intPos, 1) = "1" Then
-					g.DrawLine(pnBlack, intLeft, intTop, intLeft, intTop + strCodeBarWidth)
+					g.DrawLine(pnBlack, intLeft, intTop, intLeft, intTop + intTallBarHeight)
 				End If
 				intLeft += sngNarrowBar
 			Next intPos
 
 			For intPos = 7 To 12
 				strKey = Mid(strNumberCodes, (InStr(1, strLetters, Mid(strCodeBar, intPos, 1)) - 1) * 7 + 1, 7)
-				sngBottomValue = intTop + strCodeBarHeight
+				intBarBottom = intTop + intShortBarHeight
 				'The last digit gets a longer line
 				If intPos = 12 Then
-					sngBottomValue = intTop + strCodeBarWidth
+					intBarBottom = intTop + intTallBarHeight
 				End If
 				'Iterate through the digits and display lines for the zero digits.
 				For intBarPos = 1 To 7
 					' Right-hand digits draw on "0" bits, the complement of the left-hand
 					' codes.
 					If Mid(strKey, intBarPos, 1) = "0" Then
-						g.DrawLine(pnBlack, intLeft, intTop, intLeft, sngBottomValue)
+						g.DrawLine(pnBlack, intLeft, intTop, intLeft, intBarBottom)
 					End If
 					intLeft += sngNarrowBar
 				Next intBarPos
@@ -1200,7 +1200,7 @@ Public Class ClsCDRLabelVersion
 			'Display the trailing guards, longer line
 			For intPos = 1 To strThirdGuard.Length
 				If Mid(strThirdGuard, intPos, 1) = "1" Then
-					g.DrawLine(pnBlack, intLeft, intTop, intLeft, intTop + strCodeBarWidth)
+					g.DrawLine(pnBlack, intLeft, intTop, intLeft, intTop + intTallBarHeight)
 				End If
 				intLeft += sngNarrowBar
 			Next intPos

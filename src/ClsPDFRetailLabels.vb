@@ -293,7 +293,7 @@ Public Class ClsPDFRetailLabels
             mstrPrevBatch = ""
             ' Labels come from the DefaultView, so any sort or filter set on that view decides
             ' which items print and in what order.
-            For Each rowion As DataRowView In mobjLabelVersions.DtRetailData.DefaultView
+            For Each drvItem As DataRowView In mobjLabelVersions.DtRetailData.DefaultView
                 intLabelCount += 1
                 ' The page break is taken before the label that no longer fits is drawn. The count
                 ' restarts at 1 because that label becomes the first one on the new page.
@@ -320,7 +320,7 @@ Public Class ClsPDFRetailLabels
 
                 'print labels data
                 For Each rowLabData As DataRow In mobjLabelVersions.DtVersionData.Rows
-                    PrintLabelData(rowion, x, y, rowLabData)
+                    PrintLabelData(drvItem, x, y, rowLabData)
                 Next
 
                 'set next x and y co-ordinates

@@ -746,11 +746,11 @@ Public Class ClsPDFSOReceipt
             Dim intT As Single = DblHeaderBottomStop
             Dim intR As Single = DblPageWidthAdj
             Dim blnHasZero As Boolean = False
-            ' This layout drops the UPC and unit. strWI carries the quantity, not an item code.
+            ' This layout drops the UPC and unit.
             Dim intWD As Integer = 35
             Dim strWD As String = FormatFixedLenString("Description", intWD)
-            Dim intWI As Integer = 6
-            Dim strWI As String = FormatFixedLenString("Qty", intWI)
+            Dim intWQ As Integer = 6
+            Dim strWQ As String = FormatFixedLenString("Qty", intWQ)
             Dim intWP As Integer = 6
             Dim strWP As String = FormatFixedLenString("Price", intWP)
             Dim intWE As Integer = 10
@@ -790,9 +790,9 @@ Public Class ClsPDFSOReceipt
                 'qty may not be the right format
                 Try
                     ' An unreadable qty prints as "000".
-                    strWI = FormatFixedLenString(row.Cells("Qty").Value, intWI)
+                    strWQ = FormatFixedLenString(row.Cells("Qty").Value, intWQ)
                 Catch ex As Exception
-                    strWI = FormatFixedLenString("000", intWI)
+                    strWQ = FormatFixedLenString("000", intWQ)
                 End Try
 
                 'price may not be a number
@@ -834,7 +834,7 @@ Public Class ClsPDFSOReceipt
                 intT = intT + 6
                 ' Qty starts at 20 with 28 of width, price at 50, and extended sits right-aligned
                 ' in the 100 to 130 box.
-                DrawText(strWI & " @", "L", intTL, intT, intTW + 3, DblLineH)
+                DrawText(strWQ & " @", "L", intTL, intT, intTW + 3, DblLineH)
                 DrawText(strWP, "L", intEL, intT, intEW, DblLineH)
                 DrawText(strWE, "R", intDL, intT, intEX, DblLineH)
 

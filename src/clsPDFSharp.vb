@@ -1528,33 +1528,33 @@ Public Class ClsPDFSharp
 
             Dim lstrBrush As XSolidBrush = XBrushes.Black
             '   Create the barcode:
-            Dim lngShortBar As Single = psngH
-            Dim lngTallBar As Single = psngH - 3
+            Dim sngGuardBarH As Single = psngH
+            Dim sngDigitBarH As Single = psngH - 3
             ' Index ranges follow the pattern built by EANtoBinary: 1-6 start, 7-48 six left
             ' digits of 7 modules, 49-53 centre, 54-95 six right digits, 96-101 end.
             For lngI = 1 To Len(lstrBin)
                 If lngI <= 6 Then                            '   Start fence
                     If Mid(lstrBin, lngI, 1) = "1" Then
-                        ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, lngShortBar)
+                        ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, sngGuardBarH)
                     End If
                 ElseIf lngI <= 48 Then                      '   Number (left)
                     If Mid(lstrBin, lngI, 1) = "1" Then
-                        ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, lngTallBar)
+                        ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, sngDigitBarH)
                     End If
                 ElseIf lngI <= 53 Then                      '   Center fence
                     If Mid(lstrBin, lngI, 1) = "1" Then
-                        ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, lngShortBar)
+                        ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, sngGuardBarH)
                     End If
                 ElseIf lngI <= 95 Then                      '   Number (right)
                     If Mid(lstrBin, lngI, 1) = "1" Then
-                        ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, lngTallBar)
+                        ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, sngDigitBarH)
                     End If
                 ElseIf lngI <= 101 Then                     '   End fence
                     If Mid(lstrBin, lngI, 1) = "1" Then
-                        ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, lngShortBar)
+                        ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, sngGuardBarH)
                     End If
                 ElseIf Mid(lstrBin, lngI, 1) = "1" Then    '   Latch
-                    ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, lngTallBar)
+                    ObjGraphics.DrawRectangle(lstrBrush, lngX, psngY, lngW, sngDigitBarH)
                 End If
                 ' x is recomputed from psngX each step instead of being accumulated, so
                 ' rounding does not build up across the 101 modules.
