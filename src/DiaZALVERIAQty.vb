@@ -165,17 +165,13 @@ Public Class DiaZALVERIAQty
     Private Sub DiaZALVERIAQty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ProcessKeyDown(e.KeyCode)
     End Sub
-    ''' <summary>
-    ''' Handler names do not match their buttons (this one handles Btn7); the Handles clause
-    ''' decides, and all of them forward the same way.
-    ''' </summary>
-    Private Sub Btn1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn7.KeyDown
+    Private Sub Btn7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn7.KeyDown
         ProcessKeyDown(e.KeyCode)
     End Sub
-    Private Sub Btn2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn8.KeyDown
+    Private Sub Btn8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn8.KeyDown
         ProcessKeyDown(e.KeyCode)
     End Sub
-    Private Sub Btn3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn9.KeyDown
+    Private Sub Btn9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn9.KeyDown
         ProcessKeyDown(e.KeyCode)
     End Sub
     Private Sub Btn4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn4.KeyDown
@@ -187,13 +183,13 @@ Public Class DiaZALVERIAQty
     Private Sub Btn6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn6.KeyDown
         ProcessKeyDown(e.KeyCode)
     End Sub
-    Private Sub Btn7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn1.KeyDown
+    Private Sub Btn1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn1.KeyDown
         ProcessKeyDown(e.KeyCode)
     End Sub
-    Private Sub Btn8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn2.KeyDown
+    Private Sub Btn2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn2.KeyDown
         ProcessKeyDown(e.KeyCode)
     End Sub
-    Private Sub Btn9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn3.KeyDown
+    Private Sub Btn3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn3.KeyDown
         ProcessKeyDown(e.KeyCode)
     End Sub
     Private Sub Btn0_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Btn0.KeyDown
@@ -247,16 +243,16 @@ Public Class DiaZALVERIAQty
     Private Sub DiaZALVERIAQty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
-    Private Sub Btn1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn7.KeyPress
+    Private Sub Btn7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn7.KeyPress
         ' A digit key is appended before validation, so ProcessKeyPress sees the new length.
         If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
-    Private Sub Btn2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn8.KeyPress
+    Private Sub Btn8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn8.KeyPress
         If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
-    Private Sub Btn3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn9.KeyPress
+    Private Sub Btn9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn9.KeyPress
         If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
@@ -272,15 +268,15 @@ Public Class DiaZALVERIAQty
         If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
-    Private Sub Btn7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn1.KeyPress
+    Private Sub Btn1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn1.KeyPress
         If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
-    Private Sub Btn8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn2.KeyPress
+    Private Sub Btn2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn2.KeyPress
         If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub
-    Private Sub Btn9_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn3.KeyPress
+    Private Sub Btn3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Btn3.KeyPress
         If e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c Then strData = strData & e.KeyChar
         e.Handled = ProcessKeyPress(e.KeyChar)
     End Sub

@@ -659,7 +659,7 @@ Public Class diaDEPLabels
     ''' After a lookup the text box is empty, so a later Validated event sees no text and
     ''' ValidateItem2 returns False without a second lookup.
     ''' </summary>
-    Private Sub TxtItemNo_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtItem.Validated
+    Private Sub txtItem_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtItem.Validated
         If Me.ValidateItem2 Then ShowVersion()
     End Sub
     ''' <summary>

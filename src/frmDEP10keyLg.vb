@@ -39,7 +39,7 @@ Public Class frmDEP10keyLg
         modDEPGlobals.objSettings.intFrm10KeyInstance += 1
     End Sub
 
-    Private Sub DiaZALVERIA10keyLg_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDEP10keyLg_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             strData = ""
 
@@ -111,7 +111,7 @@ Public Class frmDEP10keyLg
         End Try
     End Function
 
-    Private Sub DiaZALVERIA10keyLg_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub frmDEP10keyLg_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ProcessKeyDown(e.KeyCode)
     End Sub
 
@@ -200,7 +200,7 @@ Public Class frmDEP10keyLg
         End Try
     End Sub
 
-    Private Sub DiaZALVERIA10keyLg_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub frmDEP10keyLg_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         ' Val of a single character is above zero only for 1 to 9, so "0" is tested on its own.
         ' Other characters never reach ProcessKeyPress.
         If Val(e.KeyChar()) > 0 Or e.KeyChar() = "0" Then

@@ -371,7 +371,7 @@ Public Class FrmDEPPrintLabels
         End If
     End Sub
     '###############################################################################################################################
-    Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
+    Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
         Try
             ' This is only a warning; the export still runs with one row or none.
             If mcls.ObjLabelVersions.DtRetailData.Rows.Count <= 1 Then

@@ -43,7 +43,7 @@ Public Class frmDEPTemplates
     ''' <summary>
     ''' Two separate Try blocks, so a failure setting up tablet support still lets the grid load.
     ''' </summary>
-    Private Sub frmDACViewTemplates_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDEPTemplates_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Dim frmControls As New clsCDRControls(Me)
 

@@ -136,7 +136,7 @@ Partial Public Class frmDEPmain
         mblnDisplayItemCount = Not mblnDisplayItemCount
     End Sub
     'used to select all orders in the grid
-    Private Sub RdoSelectAll_CheckedChanged(sender As Object, e As EventArgs) Handles RdoSelectAll.Click
+    Private Sub RdoSelectAll_Click(sender As Object, e As EventArgs) Handles RdoSelectAll.Click
         Try
             Dim intOrderID As String
 
@@ -171,7 +171,7 @@ Partial Public Class frmDEPmain
 
     End Sub
     'used to deselect all orders in the grid
-    Private Sub RdoClearAll_CheckedChanged(sender As Object, e As EventArgs) Handles RdoClearAll.Click
+    Private Sub RdoClearAll_Click(sender As Object, e As EventArgs) Handles RdoClearAll.Click
         Try
 
             Dim intOrderID As String
