@@ -195,15 +195,15 @@ Partial Public Class FrmZALVERIAOrderEdit
     ''' starts an item lookup.
     ''' </summary>
     Public Function ProcessEnteredData(ByVal pstr As String) As Boolean
-        Dim pstrLen As Integer = pstr.Trim.Length
+        Dim intLen As Integer = pstr.Trim.Length
         Try
             'see if nothing has been entered
-            If pstrLen = 0 Then
+            If intLen = 0 Then
                 Throw New Exception("Enter item/upc number before pressing Enter")
             End If
 
             'if item nbr has been entered then check if keyed value is qty or item number
-            If pstrLen < 4 Then
+            If intLen < 4 Then
                 'error enter item num first check
                 If mstrItemUPC.Trim.Length = 0 Then
                     Throw New Exception("Enter item/upc number before entering a quantity")

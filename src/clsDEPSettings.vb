@@ -317,18 +317,15 @@ Partial Public Class clsDEPSettings
         End Set
     End Property
 
-    Private mobjItems2 As clsSQLItems
-    ''' <summary>
-    ''' This property is backed by mobjItems2, not a field named after it.
-    ''' </summary>
+    Private mobjItems As clsSQLItems
     Public Property objItems() As clsSQLItems
         Get
-            If mobjItems2 Is Nothing Then mobjItems2 = New clsSQLItems()
+            If mobjItems Is Nothing Then mobjItems = New clsSQLItems()
 
-            objItems = mobjItems2
+            objItems = mobjItems
         End Get
         Set(ByVal Value As clsSQLItems)
-            mobjItems2 = Value
+            mobjItems = Value
         End Set
     End Property
 

@@ -1014,11 +1014,11 @@ Public Class clsSQLOrderLines
             strResult = pstrValue
             ' Val reads only the leading numeric part. The original text is kept unless a branch
             ' below replaces it.
-            Dim dblVal As Long = Val(strResult)
-            If dblVal < 1 Then
+            Dim lngVal As Long = Val(strResult)
+            If lngVal < 1 Then
                 strResult = strZeroes & strBlanks
-            ElseIf dblVal.ToString.Length > pintLen Then
-                strResult = dblVal.ToString.Substring(0, pintLen)
+            ElseIf lngVal.ToString.Length > pintLen Then
+                strResult = lngVal.ToString.Substring(0, pintLen)
             End If
             If strResult.Length < 6 Then
                 strResult = strResult.PadLeft(6, "0")

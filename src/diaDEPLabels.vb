@@ -446,9 +446,9 @@ Public Class diaDEPLabels
             ' Without version data there is nothing to render.
             If mcls.ObjLabelVersions.DtVersionData Is Nothing Then Return False
 
-            Dim lngCust As String = ""
-            Dim lngItem As String = ""
-            Dim lngItemLast As String = ""
+            Dim strCust As String = ""
+            Dim strItem As String = ""
+            Dim strItemLast As String = ""
             Dim drRetailData As DataRow
             Dim imgRSL As System.Drawing.Image
             Try
@@ -456,26 +456,26 @@ Public Class diaDEPLabels
                 ' "1234". Fixed customer and item numbers are used when nothing is selected, so
                 ' the preview can still render.
                 If Me.cboCusts.Text.Trim.Length > 0 Then
-                    lngCust = (Me.cboCusts.Text.Split(":"))(0)
+                    strCust = (Me.cboCusts.Text.Split(":"))(0)
                 Else
-                    lngCust = "204308"
+                    strCust = "204308"
                 End If
                 If mobjItem2 Is Nothing Then
-                    lngItem = "001003"
+                    strItem = "001003"
                 Else
                     If mobjItem2.strItemNum.Trim.Length > 0 Then
-                        lngItem = mobjItem2.strItemNum.Trim
+                        strItem = mobjItem2.strItemNum.Trim
                     Else
-                        lngItem = "001003"
+                        strItem = "001003"
                     End If
                 End If
             Catch ex As Exception
 
             End Try
 
-            If (lngItemLast.Trim.Length = 0 Or lngItemLast <> lngItem) AndAlso lngItem.Length > 0 Then
-                If mcls.ObjLabelVersions.ImportRetailItemsFromDB(lngCust, lngItem, True) = False Then Call AddToLog("***Couldn't load item: " & lngItem)
-                lngItemLast = lngItem
+            If (strItemLast.Trim.Length = 0 Or strItemLast <> strItem) AndAlso strItem.Length > 0 Then
+                If mcls.ObjLabelVersions.ImportRetailItemsFromDB(strCust, strItem, True) = False Then Call AddToLog("***Couldn't load item: " & strItem)
+                strItemLast = strItem
             End If
 
             Try
@@ -612,7 +612,7 @@ Public Class diaDEPLabels
         Try
 
             Dim lngSO As Integer
-            Dim lngCust As String
+            Dim strCust As String
 
             ' A blank or non-numeric order gives 0 and loads nothing.
             lngSO = Val(Me.cboSalesOrder.Text)
@@ -620,9 +620,9 @@ Public Class diaDEPLabels
 
             ' Rows.Find needs a primary key on DtCustSOs. An order that is not found returns
             ' Nothing, and the resulting error text is shown in lblSOdesc.
-            lngCust = mcls.DtCustSOs.Rows.Find(lngSO.ToString())("CustNum").ToString()
+            strCust = mcls.DtCustSOs.Rows.Find(lngSO.ToString())("CustNum").ToString()
 
-            If mcls.ObjLabelVersions.ImportSOLinesFromDB(lngCust, lngSO) = False Then Call AddToLog("***Couldn't load order: " & lngSO)
+            If mcls.ObjLabelVersions.ImportSOLinesFromDB(strCust, lngSO) = False Then Call AddToLog("***Couldn't load order: " & lngSO)
 
             ' Produces text such as "<EntryDt> Lines: 3".
             Me.lblSOdesc.Text = mcls.DtCustSOs.Rows.Find(lngSO.ToString())("EntryDt").ToString() & " Lines: " & mcls.ObjLabelVersions.DtRetailData.Rows.Count

@@ -54,7 +54,7 @@ Public Class frmDEPOrderView
     End Sub
 
     Public Sub Dialog_Load(ByVal pstrOrderID As String)
-        Dim blnX As Boolean
+        Dim blnLoaded As Boolean
 
         Try
             Dim cntrlMgr As New clsCDRControls(Me)
@@ -70,17 +70,17 @@ Public Class frmDEPOrderView
             lblMessage.Text = ""
             ' A failed order load is only reported. LoadUI still runs against whatever objSelOrder
             ' holds, and a non-numeric ID throws and is caught below.
-            blnX = objSettings.objSelOrder.LoadOrder(CInt(pstrOrderID))
-            If blnX = True Then
+            blnLoaded = objSettings.objSelOrder.LoadOrder(CInt(pstrOrderID))
+            If blnLoaded = True Then
                 strMessage("Order Loaded:" & pstrOrderID)
             Else
                 strMessage("*** Order Not Loaded:" & pstrOrderID)
             End If
 
-            blnX = LoadUI()
+            blnLoaded = LoadUI()
             ' ShowDialog only runs when every tab loads; otherwise the form is never shown, and
             ' the error ends up in mstrError and lblMessage.
-            If blnX = False Then Throw New System.Exception(mstrError)
+            If blnLoaded = False Then Throw New System.Exception(mstrError)
             Me.ShowDialog()
 
         Catch ex As Exception

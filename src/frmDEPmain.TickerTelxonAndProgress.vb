@@ -138,12 +138,12 @@ Partial Public Class frmDEPmain
     'used to select all orders in the grid
     Private Sub RdoSelectAll_Click(sender As Object, e As EventArgs) Handles RdoSelectAll.Click
         Try
-            Dim intOrderID As String
+            Dim strOrderID As String
 
             For intRow As Integer = 0 To dgOrders.Rows.Count - 1
 
                 'Skip any order with no lines
-                intOrderID = dgOrders.Rows(intRow).Cells("OrderId").Value.ToString
+                strOrderID = dgOrders.Rows(intRow).Cells("OrderId").Value.ToString
                 ' The line count is compared as text. A row whose count is "0" gets a message box
                 ' and is neither marked nor set ready to send.
                 If dgOrders.Rows(intRow).Cells("LineCnt").Value.ToString() = "0" Then
@@ -157,7 +157,7 @@ Partial Public Class frmDEPmain
 
                 ' A non-numeric or empty OrderId throws here. The loop then stops, and rows
                 ' already handled stay ready to send.
-                mobjSQLOrders.ReadyToSend(CType(intOrderID, Integer))
+                mobjSQLOrders.ReadyToSend(CType(strOrderID, Integer))
 
             Next intRow
 
@@ -174,18 +174,18 @@ Partial Public Class frmDEPmain
     Private Sub RdoClearAll_Click(sender As Object, e As EventArgs) Handles RdoClearAll.Click
         Try
 
-            Dim intOrderID As String
+            Dim strOrderID As String
 
             For intRow As Integer = 0 To dgOrders.Rows.Count - 1
 
-                intOrderID = dgOrders.Rows(intRow).Cells("OrderId").Value.ToString
+                strOrderID = dgOrders.Rows(intRow).Cells("OrderId").Value.ToString
                 'Clear any select bits
                 dgOrders.Rows(intRow).Cells("Selected").Value = "0"
                 dgOrders.Rows(intRow).Cells("Send").Value = "false"
 
                 ' Unlike select-all, there is no line-count check, so every row, even an empty
                 ' order, is placed on hold.
-                mobjSQLOrders.PlaceOnHold(CType(intOrderID, Integer))
+                mobjSQLOrders.PlaceOnHold(CType(strOrderID, Integer))
 
             Next intRow
 
