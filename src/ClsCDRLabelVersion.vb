@@ -146,8 +146,8 @@ Public Class ClsCDRLabelVersion
 
 		Try
 			'Set up the base graphics 
-			Dim intBaseX As Integer = CInt((0))
-			Dim intBaseY As Integer = CInt((0))
+			Dim intBaseX As Integer = 0
+			Dim intBaseY As Integer = 0
 			' The bitmap is the label size in pixels. Each row of pdtVerData is one field with
 			' its Field name, XPos, YPos, Width, Height, Font, FontSize, FontColor and Align.
 			Dim intBaseWidth As Integer = CInt(pobjSheet.SngLabWidthPixels)
@@ -747,8 +747,8 @@ Public Class ClsCDRLabelVersion
 		'Creates an EAN8 barcode graphic with width pintBCWidth and height pintBCHeight
 		'and saves it to pstrFilename
 		Try
-			Dim intImageX As Integer = CInt((0))
-			Dim intimageY As Integer = CInt((0))
+			Dim intImageX As Integer = 0
+			Dim intimageY As Integer = 0
 			Dim intimageWidth As Integer = pintBCWidth
 			Dim intimageHeight As Integer = pintBCHeight
 
@@ -876,8 +876,8 @@ Public Class ClsCDRLabelVersion
 		'Creates a 3 of 9 barcode graphic with width pintBCWidth and height pintBCHeight
 		'and saves it to pstrFilename
 		Try
-			Dim intImageX As Integer = CInt((0))
-			Dim intimageY As Integer = CInt((0))
+			Dim intImageX As Integer = 0
+			Dim intimageY As Integer = 0
 			Dim intimageWidth As Integer = pintBCWidth
 			Dim intimageHeight As Integer = pintBCHeight
 
@@ -1065,8 +1065,8 @@ Public Class ClsCDRLabelVersion
 		'Creates a UPCA barcode graphic with width pintBCWidth and height pintBCHeight
 		'and saves it to pstrFilename
 		Try
-			Dim intImageX As Integer = CInt((0))
-			Dim intimageY As Integer = CInt((0))
+			Dim intImageX As Integer = 0
+			Dim intimageY As Integer = 0
 			Dim intimageWidth As Integer = pintBCWidth
 			Dim intimageHeight As Integer = pintBCHeight
 
@@ -1108,9 +1108,7 @@ Public Class ClsCDRLabelVersion
 		Dim strLetters As String = "0123456789"
 		Dim strNumberCodes As String = "0001101001100100100110111101010001101100010101111011101101101110001011" 'Left to Right bit codes
 		Dim strFirstGuard As String = "101"
-		Dim strP1_6IndBitCodes() As String = {"0001101", "0011001", "0010011", "0111101", "0100011", "0110001", "0101111", "0111011", "0110111", "0001011"}
 		Dim strSecondGuard As String = "01010"
-		Dim strP7_12IndBitCodes() As String = {"1110010", "1100110", "1101100", "1000010", "1011100", "1001110", "1010000", "1000100", "1001000", "1110100"}
 		Dim strThirdGuard As String = "101"
 
 		Dim intPos As Integer = 0
@@ -1259,8 +1257,8 @@ Public Class ClsCDRLabelVersion
 		'Creates an MSI barcode graphic with width pintBCWidth and height pintBCHeight
 		'and saves it to pstrFilename
 		Try
-			Dim intImageX As Integer = CInt((0))
-			Dim intimageY As Integer = CInt((0))
+			Dim intImageX As Integer = 0
+			Dim intimageY As Integer = 0
 			Dim intimageWidth As Integer = pintBCWidth
 			Dim intimageHeight As Integer = pintBCHeight
 
@@ -1304,7 +1302,6 @@ Public Class ClsCDRLabelVersion
 
 		Dim strStartPattern As String = "110"
 		Dim strEndPattern As String = "1001"
-		Dim strBinaryKeys() As String = "0000,0001,0010,0011,0100,0101,0110,0111,1000,1001".Split(","c)
 		Dim strNumberCodes() As String = "100100100100,100100100110,100100110100,100100110110,100110100100,100110100110,100110110100,100110110110,110100100100,110100100110".Split(","c)
 
 		Dim Pen1 As Pen = New Pen(Color.Black, 1)
@@ -1321,7 +1318,6 @@ Public Class ClsCDRLabelVersion
 			strNewPattern = strStartPattern
 
 			For intCharPosition = 1 To strBCKey.Length
-				strBCKey.Substring(intCharPosition - 1, 1)
 				If InStr(1, strLetters, strBCKey.Substring(intCharPosition - 1, 1)) = 0 Then
 					Throw New Exception("MSI barcode can only contain digits: 0-9")
 				End If

@@ -490,7 +490,7 @@ Partial Public Class FrmZALVERIAOrderEdit
                 ' AddScanWithItem.
                 For i As Integer = 1 To .barCodes.Count
                     strScanCode = CStr(.barCodes(i).barcode)
-                    strSymbology = CStr(.barCodes(i).readableSymbology)
+                    strSymbology = .barCodes(i).readableSymbology
                     'Looks at the first character of the field to determine the processing method.
                     Select Case strScanCode.Substring(0, 1)
                         Case "Q"

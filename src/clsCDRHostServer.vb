@@ -1141,7 +1141,7 @@ Public Class clsCDRHostServer
             ' missing file or an error counts as out of date; a file written yesterday at 23:59
             ' gives True.
             If objCurrentFile.Exists Then
-                If CDate(objCurrentFile.LastWriteTime.Date) = Today.Date Then
+                If objCurrentFile.LastWriteTime.Date = Today.Date Then
                     blnNoError = False
                 End If
             End If

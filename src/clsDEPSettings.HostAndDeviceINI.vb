@@ -265,7 +265,7 @@ Partial Public Class clsDEPSettings
 
 
 			'Check to see if this is a key = value command line or not
-			If CInt(pstrCmdLine.IndexOf("^")) < 0 Then
+			If pstrCmdLine.IndexOf("^") < 0 Then
 				Return True
 			End If
 

@@ -1305,7 +1305,6 @@ Public Class ClsPDFSharp
         Try
             Dim lstrStrings As String
             Dim strBin As String
-            Dim strFoo As String
             Dim lintLen As Integer
             If pstrBC.Length <> 8 Then Return False
             '   EAN-8 has 4 digits in left hand code and 4 in right code.
@@ -1401,7 +1400,6 @@ Public Class ClsPDFSharp
         Dim lstrStrings As String
         Dim lstrLeftAlpha As String
         Dim strBin As String
-        Dim strFoo As String
         Dim lintLen As Integer
         Dim lstrLeft() As String
         lstrStrings = "0123456789"

@@ -1135,21 +1135,16 @@ Public Class ClsSQLOrder
     ''' </summary>
     Public Function CreateLocalRCVFile() As Boolean
         Dim strComplete As String = ""
-        Dim strDebugNoteStage As String = ""
         Try
-            strDebugNoteStage = ""
 
             If Not System.IO.Directory.Exists(objSettings.strLocalExportPath) Then
-                strDebugNoteStage += "Creating Directory. "
                 System.IO.Directory.CreateDirectory(objSettings.strLocalExportPath)
             End If
             If System.IO.File.Exists(objSettings.strLocalExportPath + "\" + objSettings.strRCVFilename) Then
-                strDebugNoteStage += "File exists so delete it. "
                 System.IO.File.Delete(objSettings.strLocalExportPath + "\" + objSettings.strRCVFilename)
             End If
             strComplete = ""
             System.IO.File.WriteAllText(objSettings.strLocalExportPath + "\" + objSettings.strRCVFilename, strComplete)
-            strDebugNoteStage += "Create an empty file. "
 
 
             Return (True)

@@ -574,7 +574,6 @@ Public Class clsSQLScanner
         Dim strItemNum As String = ""
         Dim strPrevItemNum As String = ""
         Dim blnUnit1 As Boolean = True
-        Dim blnGTR As Boolean = False
 
         Dim strBlanks As String = "0"
         Dim strBlankUnits As String = ""

@@ -1531,8 +1531,8 @@ Partial Public Class frmDEPOrderEdit
         Try
             objSQLScanner.DeleteScansForOrder(objSettings.objSelOrder.IntOrderID)
             For i As Integer = 1 To mclsBarCodes.barCodes.Count
-                strScanCode = CStr(mclsBarCodes.barCodes(i).barCode)
-                strSymbology = CStr(mclsBarCodes.barCodes(i).readableSymbology)
+                strScanCode = mclsBarCodes.barCodes(i).barCode
+                strSymbology = mclsBarCodes.barCodes(i).readableSymbology
                 Select Case strScanCode.Substring(0, 1)
                     Case "Q"
                         If blnAdd Then
