@@ -568,16 +568,16 @@ Partial Public Class FrmZALVERIAOrderEdit
                 ' Types 0 and 7 reset mblnAlreadyLoaded, so the next clear asks again. Types 1 and
                 ' 2 leave it as it was. Type 6 only shows a message.
                 Select Case objSettings.intScanType
-                    Case 0
+                    Case ScanType.DEPFlash
                         If Clear() = False Then Throw New Exception(mstrError)
                         mblnAlreadyLoaded = False
-                    Case 1
+                    Case ScanType.TextFile
                         If ClearDataViaText() = False Then Throw New Exception(mstrError)
-                    Case 2
+                    Case ScanType.CSVFile
                         If ClearDataViaCSV() = False Then Throw New Exception(mstrError)
-                    Case 6
+                    Case ScanType.Opticon9728
                         MsgBox("Opticon 9728 is not supported in this version. Download version 1.1.38")
-                    Case 7
+                    Case ScanType.Motorola3070
                         If ClearCS3070() = False Then Throw New Exception(mstrError)
                         mblnAlreadyLoaded = False
                     Case Else

@@ -140,9 +140,9 @@ Public Class clsCDREvents
     Public Function WriteToLog(ByVal pintEventID As Integer, ByVal pstrMessage As String) As Boolean
         Try
             If mblnWriteToLog Then
-                If pintEventID = 400 Then
+                If pintEventID = genuEventLog.inteDEWarning Then
                     objEventLog.WriteEntry(pstrMessage, EventLogEntryType.Warning, pintEventID)
-                ElseIf pintEventID = 500 Then
+                ElseIf pintEventID = genuEventLog.inteDEError Then
                     objEventLog.WriteEntry(pstrMessage, EventLogEntryType.Error, pintEventID)
                 Else
                     objEventLog.WriteEntry(pstrMessage, EventLogEntryType.Information, pintEventID)

@@ -212,7 +212,7 @@ Partial Public Class clsDEPSettings
             srFile = System.IO.File.OpenText(pstrPathFile)
             ' Section 0 means no header has been seen yet, so lines before the first header are
             ' skipped.
-            intSect = 0
+            intSect = genuINIGroup.inteINIInvalid
 
             Try
                 With srFile
@@ -232,30 +232,28 @@ Partial Public Class clsDEPSettings
                                 ' current section.
                                 Select Case strData
                                     Case "[H" 'Host Defaults
-                                        intSect = 1
+                                        intSect = genuINIGroup.inteINIHost
                                     Case "[M" 'Mode
-                                        intSect = 3
-                                    ' The company section is handled by ProcessDeviceINI. The
-                                    ' section numbers 1, 2, 3 and 7 are only used within this
-                                    ' method.
+                                        intSect = genuINIGroup.inteINIMode
+                                    ' The company section is handled by ProcessDeviceINI.
                                     Case "[C" 'Company
-                                        intSect = 2
+                                        intSect = genuINIGroup.inteINIDevice
                                     Case "[R"
-                                        intSect = 7
+                                        intSect = genuINIGroup.inteINIReasons
                                         ' Reasons start empty at each reasons header.
                                         mstrReasons = ""
 
                                     Case Else
-                                        If intSect = 0 Then Continue Do
+                                        If intSect = genuINIGroup.inteINIInvalid Then Continue Do
 
                                         Select Case intSect
-                                            Case 1 'Host Defaults
+                                            Case genuINIGroup.inteINIHost 'Host Defaults
                                                 Call ProcessHostINI(strLine)
-                                            Case 2 'Device Defaults 
+                                            Case genuINIGroup.inteINIDevice 'Device Defaults 
                                                 Call ProcessDeviceINI(strLine)
-                                            Case 3 'Mode Defaults
+                                            Case genuINIGroup.inteINIMode 'Mode Defaults
                                                 Call ProcessModeINI(strLine)
-                                            Case 7
+                                            Case genuINIGroup.inteINIReasons
                                                 Call ProcessReasonsINI(strLine)
 
                                         End Select

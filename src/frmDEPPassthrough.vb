@@ -240,21 +240,21 @@ Public Class frmDEPPassthrough
             ' The scan types are 0 for the scanner, 1 for the text file and 2 for the CSV file.
             ' Any other value stops the run before anything is saved.
             Select Case objSettings.intScanType
-                Case 0
+                Case ScanType.DEPFlash
                     'Opticon Bluetooth Scanner
                     If Not ReceiveData() Then
                         Throw New Exception(mstrError)
                     End If
                     strMoreInfo = "Scanner data was received"
 
-                Case 1
+                Case ScanType.TextFile
                     'Text file
                     If Not ReceiveDataViaText() Then
                         Throw New Exception(mstrError)
                     End If
                     strMoreInfo = "Text file was received"
 
-                Case 2
+                Case ScanType.CSVFile
                     'CSV file
                     If Not ReceiveDataViaCSV() Then
                         Throw New Exception(mstrError)
@@ -851,15 +851,15 @@ Public Class frmDEPPassthrough
             strMessage("")
 
             Select Case objSettings.intScanType
-                Case 0
+                Case ScanType.DEPFlash
                     'Opticon Bluetooth Scanner
                     If Not Clear() Then Throw New Exception(mstrError)
 
-                Case 1
+                Case ScanType.TextFile
                     'Text Files
                     If Not ClearDataViaText() Then Throw New Exception(mstrError)
 
-                Case 2
+                Case ScanType.CSVFile
                     'CSV
                     If Not ClearDataViaCSV() Then Throw New Exception(mstrError)
 

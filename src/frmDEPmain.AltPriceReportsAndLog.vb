@@ -183,7 +183,7 @@ Partial Public Class frmDEPmain
             RefreshAltPriceUI = True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - RefreshPriceUI : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshPriceUI : " & mstrError)
             strMessageBox(mstrError, 1)
             RefreshAltPriceUI = False
         End Try
@@ -221,7 +221,7 @@ Partial Public Class frmDEPmain
             End If
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - DO Updates : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - DO Updates : " & mstrError)
             strMessageBox(mstrError, 1)
         End Try
     End Sub
@@ -279,7 +279,7 @@ Partial Public Class frmDEPmain
             RefreshDOUI = True
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - RefreshDOUI : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - RefreshDOUI : " & mstrError)
             strMessageBox(mstrError, 1)
             RefreshDOUI = False
         End Try

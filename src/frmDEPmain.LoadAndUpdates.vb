@@ -122,7 +122,7 @@ Partial Public Class frmDEPmain
             End If
         Catch ex As Exception
             mstrError = ex.Message
-            objEvents.WriteToLog(500, "Summary - Price Updates : " & mstrError)
+            objEvents.WriteToLog(genuEventLog.inteDEError, "Summary - Price Updates : " & mstrError)
             strMessageBox(mstrError, 1)
         End Try
     End Sub
