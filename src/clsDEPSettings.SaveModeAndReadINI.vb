@@ -210,7 +210,7 @@ Partial Public Class clsDEPSettings
             Dim strData As String = ""
 
             srFile = System.IO.File.OpenText(pstrPathFile)
-            ' Section 0 means no header has been seen yet, so lines before the first header are
+            ' No header has been seen yet, so lines before the first header are
             ' skipped.
             intSect = genuINIGroup.inteINIInvalid
 
