@@ -288,7 +288,7 @@ Partial Public Class clsDEPSettings
 
 					If (SetRegistryValueWithEncryption(strConfigField, strConfigValue, mstrError) = False) Then Throw New Exception(mstrError)
 
-					objSettings.strColDevPort = strConfigValue
+					objSettings.intScanType = CInt(strConfigValue)
 
 				Case Else
 					mstrMessage += "Command not valid : " & pstrCmdLine & vbNewLine

@@ -928,15 +928,16 @@ Public Class ClsSQLOrder
                 strData += "  "
             End Try
             Try
+                Dim strHeaderMessage As String = mstrMessage
                 Select Case mintType
-                    ' mstrMessage itself is changed, not a copy, so each call on type 3 adds
-                    ' another prefix. "SHIP " plus a six-character date takes 11 positions,
-                    ' leaving 12 of the 23 for the original text.
-                    Case 3  'retail inventory override message AND shipdate
+                    ' The prefix goes on a copy, so the stored message keeps its text. "SHIP " plus
+                    ' a six-character date takes 11 positions, leaving 12 of the 23 for the
+                    ' original text.
+                    Case 3  'pre-book override message AND shipdate
                         If StrShipDate.Trim.Length = 6 Then
-                            mstrMessage = "SHIP " + StrShipDate + mstrMessage
+                            strHeaderMessage = "SHIP " + StrShipDate + mstrMessage
                         Else
-                            mstrMessage = "SHIP 000000" + mstrMessage
+                            strHeaderMessage = "SHIP 000000" + mstrMessage
                         End If
                     Case 0
                     Case 1
@@ -951,10 +952,10 @@ Public Class ClsSQLOrder
 
                 ' Longer messages are cut to 23 and shorter ones padded with spaces, so the field
                 ' is exactly 23 wide.
-                If mstrMessage.Length > mintMessageLength Then
-                    strAttribute = mstrMessage.Substring(0, mintMessageLength)
+                If strHeaderMessage.Length > mintMessageLength Then
+                    strAttribute = strHeaderMessage.Substring(0, mintMessageLength)
                 Else
-                    strAttribute = mstrMessage
+                    strAttribute = strHeaderMessage
                 End If
                 strAttribute = strAttribute.PadRight(mintMessageLength)
                 strData += strAttribute
@@ -1002,9 +1003,9 @@ Public Class ClsSQLOrder
 
                     Case 2 'labels
                         mstrRoute = "LABEL"  'override with default
-                    Case 3  'retail inventory
+                    Case 3  'pre-book
                         mstrRoute = "PREBOK"  'override with default
-                    Case 4  'prebook
+                    Case 4  'retail inventory
                         mstrRoute = "RTLINV"
                     Case 0
                     Case 5

@@ -173,7 +173,12 @@ Partial Public Class frmDEPmain
             If blnRefreshPrice Then
                 lblPriceDate.ForeColor = Color.Red
                 lblPriceCnt.ForeColor = Color.Red
-                If mblnAutoLoadFiles Then InternalLoadPrice()
+                ' Off while it runs, as the import's redraw comes back here.
+                If mblnAutoLoadFiles Then
+                    mblnAutoLoadFiles = False
+                    InternalLoadPrice()
+                    mblnAutoLoadFiles = True
+                End If
             Else
                 lblPriceDate.ForeColor = Color.Green
                 lblPriceCnt.ForeColor = Color.Green
@@ -265,10 +270,15 @@ Partial Public Class frmDEPmain
 
             If objSettings.blnDACOffice Then
                 If blnRefreshDO Then
-                    ' The automatic reload runs before the colours below are set.
-                    If mblnAutoLoadFiles Then InternalLoadDOReports()
+                    ' The automatic reload runs after the colours are set, as the load redraws the
+                    ' labels itself. It is off while it runs, so that redraw does not load again.
                     lblDODate.ForeColor = Color.Red
                     lblDOCnt.ForeColor = Color.Red
+                    If mblnAutoLoadFiles Then
+                        mblnAutoLoadFiles = False
+                        InternalLoadDOReports()
+                        mblnAutoLoadFiles = True
+                    End If
                 Else
                     lblDODate.ForeColor = Color.Green
                     lblDOCnt.ForeColor = Color.Green

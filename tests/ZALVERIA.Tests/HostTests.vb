@@ -190,6 +190,40 @@ Public Class HostTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Auto-load on, and neither the price file nor the history file on the host: the main window
+    ''' loads each once at its start and shows them still not current, instead of loading again and
+    ''' again. A guard turns auto-load off after 30 seconds.
+    ''' </summary>
+    <Test>
+    Public Sub AutoLoadAtTheStartLoadsFilesNotCurrentOnce()
+        objSettings.blnDACOffice = True
+        objSettings.blnShowPricing = True
+        objSettings.blnAutoUpdateFiles = True
+        TestEnv.Sql("delete from FILES")
+        PutOnHost("DACOFF", "DOOG.PDF", "%PDF-1.4")
+        PutOnHost("DACOFF", "HOTLST.CSV", "ID,HOTLIST", "7,SUMMER DRINKS")
+        PutOnHost("DACOFF", "VOIDS.CSV", "MFG,PROGRAM")
+        Directory.CreateDirectory(Path.Combine(Host, "DACOFF", "S12"))
+        Dim blnLooped As Boolean = False
+        Try
+            Using frm As New frmDEPmain
+                Using tmrGuard As New Threading.Timer(Sub()
+                                                          blnLooped = True
+                                                          GetType(frmDEPmain).GetField("mblnAutoLoadFiles", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, False)
+                                                      End Sub, Nothing, 30000, Threading.Timeout.Infinite)
+                    frm.Show()
+                    Application.DoEvents()
+                End Using
+                Assert.That(blnLooped, [Is].False, "loaded again and again")
+                Assert.That({frm.lblPriceDate.Text, frm.lblDODate.Text}, [Is].EqualTo({"Never", "Never"}))
+                Assert.That({frm.lblPriceDate.ForeColor, frm.lblDODate.ForeColor}, [Is].EqualTo({Drawing.Color.Red, Drawing.Color.Red}))
+            End Using
+        Finally
+            objSettings.blnAutoUpdateFiles = False
+        End Try
+    End Sub
+
     ''' <summary>A failed office download shows the FTP object's download log, not an empty box.</summary>
     <Test>
     Public Sub UpdateDOReportsShowsTheDownloadLogWhenTheOfficeFolderIsMissing()
@@ -285,6 +319,26 @@ Public Class HostTests
         End Try
     End Sub
 
+    ''' <summary>A pre-book sent again after the server was down: its message gets the ship prefix once.</summary>
+    <Test>
+    Public Sub PrebookSentAgainKeepsItsMessage()
+        Dim strPort As String = objSettings.strHostFTPPort
+        objSettings.strRCVCode = "43"
+        PutOrder(9004)
+        TestEnv.Sql("update ORDERS set Type = 3, Message = 'BACK DOOR' where OrderID = 9004")
+        Dim objOrder As New ClsSQLOrder
+        Assert.That(objOrder.LoadOrder(9004) AndAlso objOrder.LoadLines(), objOrder.StrError)
+        Try
+            objSettings.strHostFTPPort = "1"
+            Assert.That(objOrder.SendCurrentOrder, [Is].False)
+        Finally
+            objSettings.strHostFTPPort = strPort
+        End Try
+        Assert.That(objOrder.SendCurrentOrder, [Is].True, objOrder.StrError)
+        Assert.That(File.ReadAllText(Path.Combine(Host, "IN", "S12A.43")), Does.Contain("SHIP 000000BACK DOOR"))
+        Assert.That(objOrder.StrMessage, [Is].EqualTo("BACK DOOR"))
+    End Sub
+
     ''' <summary>No device file on the host: verify connection shows offline and activation is refused.</summary>
     <Test>
     Public Sub MissingDeviceFileFailsVerifyAndActivation()
@@ -300,19 +354,27 @@ Public Class HostTests
     <Test>
     Public Sub ActivateReadsTheDownloadedSettingsFile()
         PutOnHost("DEVICES", "S12A.DAT", "Device record")
-        PutOnHost("DEVICES", "S12A.INI", "[Mode]")
+        PutOnHost("DEVICES", "S12A.INI", "[Mode]", "[Collection Device Settings]", "Port^5", "ScanType^2")
         objSettings.SaveModeSettings()
         Dim strShown As String = ""
-        Using frm As New frmDEPMode
-            frm.Show()
-            TestEnv.WhenShown("MessageBoxForm", Sub(f)
-                                                    strShown = TestEnv.MsgBoxText(f)
-                                                    f.DialogResult = DialogResult.OK
-                                                End Sub)
-            frm.btnActivate.PerformClick()
-        End Using
-        Assert.That(strShown, [Is].EqualTo("Account activated and settings initialized."))
-        Assert.That(File.Exists(objSettings.strRCVINIPathFile), [Is].False, "the settings file read is removed")
+        Dim intPrevType As Integer = objSettings.intScanType, strPrevPort As String = objSettings.strColDevPort
+        Try
+            Using frm As New frmDEPMode
+                frm.Show()
+                TestEnv.WhenShown("MessageBoxForm", Sub(f)
+                                                        strShown = TestEnv.MsgBoxText(f)
+                                                        f.DialogResult = DialogResult.OK
+                                                    End Sub)
+                frm.btnActivate.PerformClick()
+            End Using
+            Assert.That(strShown, [Is].EqualTo("Account activated and settings initialized."))
+            Assert.That(File.Exists(objSettings.strRCVINIPathFile), [Is].False, "the settings file read is removed")
+            Assert.That({objSettings.strColDevPort, CStr(objSettings.intScanType)}, [Is].EqualTo({"5", "2"}), "device port and scan type")
+        Finally
+            objSettings.intScanType = intPrevType
+            objSettings.strColDevPort = strPrevPort
+            objSettings.SaveCollectionDeviceSettings()
+        End Try
     End Sub
 
     ''' <summary>A bad zip on the host: the unzip failure is shown and nothing is loaded from it.</summary>
