@@ -12,9 +12,8 @@ Public Class ClsPDFSOReceipt
     ''' print to Letter size PDF
     ''' </summary>
     Public Function CreateLetterPDF(ByVal pstrPathFile As String, ByVal pdg As DataGridView) As Boolean
-        ' Returns False only when the file delete, the page setup or Save throws. PrintHeader and
-        ' LoadDataFromUI8 catch their own errors, so a failure inside them leaves StrError set but
-        ' the file is still saved and True is returned.
+        ' Returns False when the file delete, the page setup or Save throws, or when PrintHeader or
+        ' LoadDataFromUI8 reports a failure; nothing is saved then.
         Dim blnTemp As Boolean
 
         Try
@@ -32,8 +31,8 @@ Public Class ClsPDFSOReceipt
             Me.SetMargins(25, 25, 25, 25)
             Me.SetHeaders(10, 10, 10, 60)
 
-            Me.PrintHeader()
-            Me.LoadDataFromUI8(pdg)
+            If Not Me.PrintHeader() Then Throw New Exception(Me.StrError)
+            If Not Me.LoadDataFromUI8(pdg) Then Throw New Exception(Me.StrError)
             ' The footer is added after the body on the letter and 4 inch layouts. The 3 and 2
             ' inch rolls get a margin border instead and no footer.
             Me.SetFooter(10, 10, 10, 20)
@@ -69,8 +68,8 @@ Public Class ClsPDFSOReceipt
             Me.SetMargins(15, 15, 25, 25)
             Me.SetHeaders(5, 5, 5, 50)
 
-            Me.PrintHeader()
-            Me.LoadDataFromUI4(pdg)
+            If Not Me.PrintHeader() Then Throw New Exception(Me.StrError)
+            If Not Me.LoadDataFromUI4(pdg) Then Throw New Exception(Me.StrError)
             Me.SetFooter(10, 10, 10, 20)
 
             ObjDoc.Save(pstrPathFile)
@@ -105,8 +104,8 @@ Public Class ClsPDFSOReceipt
             Me.DrawMarginBorder()
             Me.SetHeaders(5, 5, 5, 50)
 
-            Me.PrintHeader()
-            Me.LoadDataFromUI3(pdg)
+            If Not Me.PrintHeader() Then Throw New Exception(Me.StrError)
+            If Not Me.LoadDataFromUI3(pdg) Then Throw New Exception(Me.StrError)
 
             ObjDoc.Save(pstrPathFile)
 
@@ -139,8 +138,8 @@ Public Class ClsPDFSOReceipt
             Me.DrawMarginBorder()
             Me.SetHeaders(5, 5, 5, 50)
 
-            Me.PrintHeader()
-            Me.LoadDataFromUI2(pdg)
+            If Not Me.PrintHeader() Then Throw New Exception(Me.StrError)
+            If Not Me.LoadDataFromUI2(pdg) Then Throw New Exception(Me.StrError)
 
             ObjDoc.Save(pstrPathFile)
 
@@ -271,7 +270,7 @@ Public Class ClsPDFSOReceipt
                 If (intT + 18 > DblFooterStarts) Then
                     intPage = intPage + 1
                     Me.NewPage()
-                    Me.PrintHeader()
+                    If Not Me.PrintHeader() Then Throw New Exception(Me.StrError)
                     intT = DblHeaderBottomStop
                 End If
 
@@ -370,7 +369,7 @@ Public Class ClsPDFSOReceipt
             If (intT + 30 > DblFooterStarts) Then
                 intPage = intPage + 1
                 Me.NewPage()
-                Me.PrintHeader()
+                If Not Me.PrintHeader() Then Throw New Exception(Me.StrError)
                 intT = DblHeaderBottomStop
             End If
             intT = intT + 10
@@ -451,7 +450,7 @@ Public Class ClsPDFSOReceipt
                 If (intT + 18 > DblFooterStarts) Then
                     intPage = intPage + 1
                     Me.NewPage()
-                    Me.PrintHeader()
+                    If Not Me.PrintHeader() Then Throw New Exception(Me.StrError)
                     intT = DblHeaderBottomStop
                 End If
 
@@ -541,7 +540,7 @@ Public Class ClsPDFSOReceipt
             If (intT + 30 > DblFooterStarts) Then
                 intPage = intPage + 1
                 Me.NewPage()
-                Me.PrintHeader()
+                If Not Me.PrintHeader() Then Throw New Exception(Me.StrError)
                 intT = DblHeaderBottomStop
             End If
             intT = intT + 10
@@ -620,7 +619,7 @@ Public Class ClsPDFSOReceipt
                 If (intT > DblFooterStarts) Then
                     intPage = intPage + 1
                     Me.NewPage()
-                    Me.PrintHeader()
+                    If Not Me.PrintHeader() Then Throw New Exception(Me.StrError)
                     intT = DblHeaderBottomStop
                 End If
 
@@ -776,7 +775,7 @@ Public Class ClsPDFSOReceipt
                 If (intT > DblFooterStarts) Then
                     intPage = intPage + 1
                     Me.NewPage()
-                    Me.PrintHeader()
+                    If Not Me.PrintHeader() Then Throw New Exception(Me.StrError)
                     intT = DblHeaderBottomStop
                 End If
 

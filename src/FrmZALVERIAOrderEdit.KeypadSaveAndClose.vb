@@ -152,8 +152,8 @@ Partial Public Class FrmZALVERIAOrderEdit
         'Sending POS will be different.
         Try
             Try
-                'First Save 
-                PerformSave()
+                'First Save; PerformSave reports its own failure, and an order not saved is not sent.
+                If Not PerformSave() Then Exit Sub
                 'Then  Do account checks.
                 If DateAdd(DateInterval.Day, 60, dateToExpire) < Today Then
                     'Most recent version is 60 days newer than your version.  Need to update before you can send anything.
@@ -173,8 +173,8 @@ Partial Public Class FrmZALVERIAOrderEdit
                     BtnSend.Enabled = True
                 End If
             Catch Exp As Exception
-                ' An exception from the save or the version check is only recorded here, so the
-                ' send still continues to the account check.
+                ' An exception from the version check is only recorded here, so the send still
+                ' continues to the account check.
                 mstrError = Exp.Message
             End Try
 

@@ -602,15 +602,14 @@ Partial Public Class FrmZALVERIAOrderEdit
 
             StrMessage("", 0)
 
-            ' Every result code is only reported as a message and the function still returns True.
-            ' Because of that, the caller resets mblnAlreadyLoaded even when the device could not
-            ' be initialized or cleared.
+            ' A result code other than 0 is reported as the error and returns False, so the caller
+            ' keeps mblnAlreadyLoaded when the device could not be initialized or cleared.
             lngCurrentState = clearDevice(lngCommPort1)
             Select Case lngCurrentState
                 Case 0 : StrMessage("Data clear successfully!", 0)
-                Case 1 : StrMessage("Could not initialize the device at comm port " & lngCommPort1, 0)
-                Case 2 : StrMessage("Could not clear the data on the device at comm port " & lngCommPort1, 0)
-                Case Else : StrMessage("Could not clear the data on the device at comm port " & lngCommPort1, 0)
+                Case 1 : Throw New Exception("Could not initialize the device at comm port " & lngCommPort1)
+                Case 2 : Throw New Exception("Could not clear the data on the device at comm port " & lngCommPort1)
+                Case Else : Throw New Exception("Could not clear the data on the device at comm port " & lngCommPort1)
             End Select
 
 

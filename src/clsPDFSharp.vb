@@ -919,7 +919,7 @@ Public Class ClsPDFSharp
     Public Function SetOrientation(ByVal pstr As String) As Boolean
         Try
             ' Only the exact text "Landscape" selects landscape; anything else gives portrait
-            ' 8.5 × 11 inches. Only the page orientation and the inch fields change.
+            ' 8.5 × 11 inches. The page takes the inch fields' size.
             Select Case pstr
                 Case "Landscape"
                     mobjPage.Orientation = PdfSharp.PageOrientation.Landscape
@@ -930,6 +930,8 @@ Public Class ClsPDFSharp
                     msngPWinches = 8.5F
                     msngPHinches = 11
             End Select
+            mobjPage.Width = XUnit.FromInch(msngPWinches)
+            mobjPage.Height = XUnit.FromInch(msngPHinches)
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -963,6 +965,8 @@ Public Class ClsPDFSharp
                         msngPHinches = 11
                     End If
             End Select
+            mobjPage.Width = XUnit.FromInch(msngPWinches)
+            mobjPage.Height = XUnit.FromInch(msngPHinches)
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -972,7 +976,7 @@ Public Class ClsPDFSharp
     Public Function SetPageSize(ByVal psngWidth As Single, ByVal psngHeight As Single) As Boolean
         Try
             ' A square size counts as portrait. Width and height are stored as given in
-            ' inches.
+            ' inches, and the page takes that size.
             If psngWidth > psngHeight Then
                 ObjPage.Orientation = PdfSharp.PageOrientation.Landscape
             Else
@@ -981,6 +985,8 @@ Public Class ClsPDFSharp
 
             msngPWinches = psngWidth
             msngPHinches = psngHeight
+            ObjPage.Width = XUnit.FromInch(msngPWinches)
+            ObjPage.Height = XUnit.FromInch(msngPHinches)
 
             Return True
         Catch ex As Exception
@@ -1151,6 +1157,9 @@ Public Class ClsPDFSharp
         Try
             mobjPage = Nothing
             mobjPage = ObjDoc.AddPage
+            ' A new page has the size of the pages before it.
+            mobjPage.Width = XUnit.FromInch(msngPWinches)
+            mobjPage.Height = XUnit.FromInch(msngPHinches)
             mobjGraphics = Nothing
             mobjTextFormat = Nothing
             Return True

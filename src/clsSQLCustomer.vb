@@ -750,9 +750,6 @@ Public Class clsSQLCustomer
                             Catch ex As Exception
                             End Try
                         Next
-                        ' This fills the customer properties from a history row. Fields that row
-                        ' lacks revert to their defaults.
-                        InternalFill(dro)
                         mdtDeviceHist.Rows.Add(dro)
                     End While
                     AddToLog(" Loaded: " & mdtDeviceHist.Rows.Count)

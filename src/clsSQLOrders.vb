@@ -415,6 +415,9 @@ Public Class clsSQLOrders
 									strSendOrderIDS += "," & mobjCurrentOrder.IntOrderID
 								End If
 							End If
+						Else
+							mdt.Rows(intRow)("Selected") = "0"
+							strProblems += "***Error Order: " & mdt.Rows(intRow)("OrderID").ToString & " (" & mobjCurrentOrder.ObjLines.strError & ")" + vbNewLine
 						End If
 					Else
 						mdt.Rows(intRow)("Selected") = "0"
@@ -590,6 +593,9 @@ Public Class clsSQLOrders
 									strSendOrderIDS += "," & mobjCurrentOrder.IntOrderID
 								End If
 							End If
+						Else
+							mdt.Rows(intRow)("Selected") = "0"
+							strProblems += "***Error Order: " & mdt.Rows(intRow)("OrderID").ToString & " (" & mobjCurrentOrder.ObjLines.strError & ")" + vbNewLine
 						End If
 					Else
 						mdt.Rows(intRow)("Selected") = "0"

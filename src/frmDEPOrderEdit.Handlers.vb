@@ -1356,7 +1356,8 @@ Partial Public Class frmDEPOrderEdit
 
     Private Sub btnSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSend.Click
         Try
-            SaveHeader()
+            ' An order whose header was not saved is not sent; SaveHeader reports the failure.
+            If Not SaveHeader() Then Exit Sub
             ' A version 60 days past its date must be updated before it can send; one just past its
             ' date is only warned.
             If DateAdd(DateInterval.Day, 60, dateToExpire) < Today Then

@@ -878,7 +878,8 @@ Public Class frmDEPPassthrough
     End Function
     ''' <summary>
     ''' Reads the port from settings again rather than using mlngCommPort. The status text is chosen
-    ''' from the clearDevice return code.
+    ''' from the clearDevice return code, and a code other than 0 becomes mstrError and a False
+    ''' result.
     ''' </summary>
     Private Function Clear() As Boolean
         Try
@@ -905,7 +906,7 @@ Public Class frmDEPPassthrough
                     strMessage("Could not clear the data on the device at comm port " & lngCommPort)
             End Select
 
-            ProcessReturnCode("C", lngReturnCode)
+            If Not ProcessReturnCode("C", lngReturnCode) Then Throw New Exception(mstrError)
 
             Return True
         Catch ex As Exception

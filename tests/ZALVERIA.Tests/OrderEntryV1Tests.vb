@@ -113,6 +113,9 @@ Public Class OrderEntryV1Tests
         Assert.That(strText, Does.Contain("Corner Store"))
         Assert.That(strText, Does.Contain("Blue Pens"))
         Assert.That(strText, Does.Contain("654321"))
+        Using doc = PdfSharp.Pdf.IO.PdfReader.Open(strPDF, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+            Assert.That({doc.Pages(0).Width.Point, doc.Pages(0).Height.Point}, [Is].EqualTo({612, 792}), "letter size")
+        End Using
     End Sub
 
     <Test>

@@ -270,7 +270,7 @@ Public Class OrderEntryV2Tests
     End Sub
 
     <Test>
-    Public Sub SendRefusesWhileTheAccountIsNotActivated()
+    Public Sub SendRefusesAnOrderNotSavedOrWhileTheAccountIsNotActivated()
         LoadData()
         Dim intPrevMode As Integer = objSettings.intModeIndex
         Dim strPrevFolder As String = objSettings.strHostDACFolder
@@ -285,6 +285,12 @@ Public Class OrderEntryV2Tests
                              strAsked = box.Text
                              box.DialogResult = DialogResult.Cancel
                          End Sub)
+                         ' An order that could not be saved is not sent: nothing is asked.
+                         Dim strOrderNo As String = frm.TxtRemoteOrderNo.Text
+                         frm.TxtRemoteOrderNo.Text = "X"
+                         frm.BtnSend.PerformClick()
+                         Assert.That(strAsked, [Is].Empty, "sent without the save")
+                         frm.TxtRemoteOrderNo.Text = strOrderNo
                          frm.BtnSend.PerformClick()
                      End Sub)
         Finally

@@ -111,6 +111,19 @@ Public Class PassthroughTests
         End Using
     End Sub
 
+    ''' <summary>The clear after the save finds no device on the settings' port: that is the message shown.</summary>
+    <Test>
+    Public Sub ClearThatFailsIsReported()
+        Using frm As New frmDEPPassthrough
+            frm.Show()
+            objSettings.strColDevPort = "8"
+            Dim dt As DataTable = Retrieve(frm, "UPC-A,012345678905")
+            Assert.That(dt.Rows.Count, [Is].EqualTo(1), "saved")
+            Assert.That(frm.lblMessage.Text, Does.StartWith("Error : Scanner is not connected"))
+            Assert.That(File.ReadAllText(mstrDevice), [Is].Not.Empty, "the scans stay on the device")
+        End Using
+    End Sub
+
     <Test>
     Public Sub UnknownBarcodeStaysAsScanned()
         Using frm As New frmDEPPassthrough
