@@ -930,8 +930,7 @@ Public Class ClsPDFSharp
                     msngPWinches = 8.5F
                     msngPHinches = 11
             End Select
-            mobjPage.Width = XUnit.FromInch(msngPWinches)
-            mobjPage.Height = XUnit.FromInch(msngPHinches)
+            SizePageFromInches()
             Return True
         Catch ex As Exception
             mstrError = ex.Message
@@ -965,14 +964,20 @@ Public Class ClsPDFSharp
                         msngPHinches = 11
                     End If
             End Select
-            mobjPage.Width = XUnit.FromInch(msngPWinches)
-            mobjPage.Height = XUnit.FromInch(msngPHinches)
+            SizePageFromInches()
             Return True
         Catch ex As Exception
             mstrError = ex.Message
             Return False
         End Try
     End Function
+    ''' <summary>
+    ''' Gives the current page the size held in the inch fields.
+    ''' </summary>
+    Private Sub SizePageFromInches()
+        ObjPage.Width = XUnit.FromInch(msngPWinches)
+        ObjPage.Height = XUnit.FromInch(msngPHinches)
+    End Sub
     Public Function SetPageSize(ByVal psngWidth As Single, ByVal psngHeight As Single) As Boolean
         Try
             ' A square size counts as portrait. Width and height are stored as given in
@@ -985,8 +990,7 @@ Public Class ClsPDFSharp
 
             msngPWinches = psngWidth
             msngPHinches = psngHeight
-            ObjPage.Width = XUnit.FromInch(msngPWinches)
-            ObjPage.Height = XUnit.FromInch(msngPHinches)
+            SizePageFromInches()
 
             Return True
         Catch ex As Exception
@@ -1158,8 +1162,7 @@ Public Class ClsPDFSharp
             mobjPage = Nothing
             mobjPage = ObjDoc.AddPage
             ' A new page has the size of the pages before it.
-            mobjPage.Width = XUnit.FromInch(msngPWinches)
-            mobjPage.Height = XUnit.FromInch(msngPHinches)
+            SizePageFromInches()
             mobjGraphics = Nothing
             mobjTextFormat = Nothing
             Return True
